@@ -1,0 +1,485 @@
+Imports System.Xml
+
+Partial Public Class main
+    Inherits System.Windows.Forms.Form
+
+    Public ApplicationName As String
+    Private Const TR4SysReg As String = "Software\Core Design\Tomb Raider Level Editor\System"
+    Private ApplicationPath As String
+    Public TempPath As String
+    Private bTR1Installed As Boolean
+    Private bTR2Installed As Boolean
+    Private bTR3Installed As Boolean
+    Private bTR4Installed As Boolean
+    Private bTR5Installed As Boolean
+    Public mstateTR1 As String
+    Public mstateTR2 As String
+    Public mstateTR3 As String
+    Public mstateTR4 As String
+    Public mstateTR5 As String
+    Private TitleTR1 As String
+    Private TitleTR2 As String
+    Private TitleTR3 As String
+    Private TitleTR4 As String
+    Private TitleTR5 As String
+    Private TitleShortTR1 As String
+    Private TitleShortTR2 As String
+    Private TitleShortTR3 As String
+    Private TitleShortTR4 As String
+    Private TitleShortTR5 As String
+    Public cfgTR1Path As String
+    Public cfgTR2Path As String
+    Public cfgTR3Path As String
+    Public cfgTR4Path As String
+    Public cfgTR5Path As String
+    Public cfgModPath As String
+    Public DBFile As String
+    Public StateFile As String
+    Public strError As String
+    Public strLevels As String
+    Public strMoreModPaths() As String
+    Public strNotInstalled As String
+    Public strOriginal As String
+    Public strSavingModStateFileFailed As String
+
+#Region "ModStats"
+    Public Sub ShowCurrentInstalled()
+        ReadModStates()
+        ' Games that ReadModStates skipped keep an empty state. Storing strNotInstalled in the
+        ' field means later DontInstallSame calls compare against that text.
+        If mstateTR1 = "" Then mstateTR1 = strNotInstalled
+        If mstateTR2 = "" Then mstateTR2 = strNotInstalled
+        If mstateTR3 = "" Then mstateTR3 = strNotInstalled
+        If mstateTR4 = "" Then mstateTR4 = strNotInstalled
+        If mstateTR5 = "" Then mstateTR5 = strNotInstalled
+        lblTR1InstalledMod.Text = TitleShortTR1 + ": " + mstateTR1
+        lblTR2InstalledMod.Text = TitleShortTR2 + ": " + mstateTR2
+        lblTR3InstalledMod.Text = TitleShortTR3 + ": " + mstateTR3
+        lblTR4InstalledMod.Text = TitleShortTR4 + ": " + mstateTR4
+        lblTR5InstalledMod.Text = TitleShortTR5 + ": " + mstateTR5
+        ToolTip1.SetToolTip(lblTR1InstalledMod, mstateTR1)
+        ToolTip2.SetToolTip(lblTR2InstalledMod, mstateTR2)
+        ToolTip3.SetToolTip(lblTR3InstalledMod, mstateTR3)
+        ToolTip4.SetToolTip(lblTR4InstalledMod, mstateTR4)
+        ToolTip5.SetToolTip(lblTR5InstalledMod, mstateTR5)
+        'First start?
+        DontInstallSame()
+        'Set last selected modification
+        Try
+            Dim sLastPlayed As String = XMLFiles.ReadSingleEntry(ApplicationPath & "\settings.xml", "Application", ApplicationName, "LastPlayed")
+            If Not sLastPlayed = "NoEntry" Then
+                ' lvlindex.xml maps a title to its list index. A non-numeric or out-of-range index
+                ' throws, and the empty Catch leaves nothing selected.
+                Dim iTR4LIindex As Integer = CInt(XMLFiles.ReadSingleEntry(TempPath & "\lvlindex.xml", "Title", sLastPlayed, "Index"))
+                lstModList.Items(iTR4LIindex).Selected() = True
+                lstModList.Select()
+            End If
+        Catch
+        End Try
+        Try
+            'Set last: "Sort by column"
+            Dim sSortingColumn As Integer = CInt(XMLFiles.ReadSingleEntry(ApplicationPath & "\settings.xml", "Application", ApplicationName, "SortColumn"))
+            Dim ascColumnOrder As String = XMLFiles.ReadSingleEntry(ApplicationPath & "\settings.xml", "Application", ApplicationName, "SortingColumnOrder")
+            ' Set before FirstColumnOrder so its explicit SortOrder branch decides the order.
+            ' FirstColumnOrder strips no existing "> " or "< ", so it expects header text without
+            ' an indicator.
+            m_SortingColumn = lstModList.Columns(sSortingColumn)
+            ' Only "1" restores ascending; any other stored text gives descending. A missing
+            ' SortColumn entry makes CInt throw, so no sort is applied.
+            If ascColumnOrder = "1" Then
+                'Ascending
+                FirstColumnOrder(sSortingColumn, SortOrder.Ascending)
+            Else
+                'Descending
+                FirstColumnOrder(sSortingColumn, SortOrder.Descending)
+            End If
+        Catch ex As Exception
+        End Try
+        'TR4 Volumetric Effects
+        If bTR4Installed = True Then
+            ' Read only when TR4 is installed.
+            Dim keyval As String
+            Try
+                ' Opened read-only. A missing key or value makes this throw, and the menu check
+                ' stays unchanged.
+                Dim key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(TR4SysReg, False)
+                keyval = key.GetValue("Volumetric").ToString
+                If keyval = "1" Then
+                    StrVolEffToolStripMenuItem.Checked = True
+                Else
+                    StrVolEffToolStripMenuItem.Checked = False
+                End If
+            Catch ex As Exception
+            End Try
+        End If
+    End Sub
+    ' Sort the items by a column.
+    ' Let FirstColumnOrder choose the sort order
+    ' based on the requested sorting column.
+    Private Function FirstColumnOrder(ByVal SortingColumn As Integer, ByVal SortOrder As SortOrder) As Boolean
+        ' The column that gets the indicator is m_SortingColumn, not the one at index
+        ' SortingColumn, so the caller must set m_SortingColumn first. The index only drives the
+        ' comparer.
+        Dim new_sorting_column As ColumnHeader = m_SortingColumn
+
+        If (m_SortingColumn Is Nothing) Then
+            ' New column. Sort ascending.
+            sort_order = System.Windows.Forms.SortOrder.Ascending
+        ElseIf SortOrder = System.Windows.Forms.SortOrder.Ascending Then
+            sort_order = System.Windows.Forms.SortOrder.Ascending
+        ElseIf SortOrder = System.Windows.Forms.SortOrder.Descending Then
+            sort_order = System.Windows.Forms.SortOrder.Descending
+        Else
+            ' See if this is the same column.
+            If (new_sorting_column.Equals(m_SortingColumn)) Then
+                ' Same column. Switch the sort order.
+                If (m_SortingColumn.Text.StartsWith("> ")) Then
+                    sort_order = System.Windows.Forms.SortOrder.Descending
+                Else
+                    sort_order = System.Windows.Forms.SortOrder.Ascending
+                End If
+            Else
+                ' New column. Sort ascending.
+                sort_order = System.Windows.Forms.SortOrder.Ascending
+            End If
+        End If
+
+        ' Save the new sorting column.
+        m_SortingColumn = new_sorting_column
+
+        ' Display the new sort order.
+        If (sort_order = System.Windows.Forms.SortOrder.Ascending) Then
+            ' "> " marks ascending and "< " descending. The click handler reads this prefix to
+            ' toggle and removes exactly two characters with Substring(2), so the markers must
+            ' stay two characters long.
+            m_SortingColumn.Text = "> " & m_SortingColumn.Text
+        Else
+            m_SortingColumn.Text = "< " & m_SortingColumn.Text
+        End If
+
+        ' Create a comparer.
+        lstModList.ListViewItemSorter = New ListViewComparer(SortingColumn, sort_order)
+
+        ' Sort.
+        lstModList.Sort()
+
+    End Function
+    Private m_SortingColumn As ColumnHeader
+    Private sort_order As System.Windows.Forms.SortOrder
+    Private Sub lstModList_ColumnClick(ByVal sender As System.Object, _
+            ByVal e As System.Windows.Forms.ColumnClickEventArgs)
+        ' Get the new sorting column.
+        Dim new_sorting_column As ColumnHeader = lstModList.Columns(e.Column)
+        ' Only the column index is stored here.
+        XMLFiles.WriteSingleEntry(ApplicationPath & "\settings.xml", "Application", ApplicationName, "SortColumn", e.Column)
+
+        ' Determine what the last sorting column was.
+        Dim SortOrder As System.Windows.Forms.SortOrder
+        ' Only when no sort was restored at start-up; then there is no prefix to strip.
+        If (m_SortingColumn Is Nothing) Then
+            ' New column. Sort ascending.
+            SortOrder = System.Windows.Forms.SortOrder.Ascending
+        Else
+            ' See if this is the same column.
+            If (new_sorting_column.Equals(m_SortingColumn)) Then
+                ' Same column. Switch the sort order.
+                If (m_SortingColumn.Text.StartsWith("> ")) Then
+                    SortOrder = System.Windows.Forms.SortOrder.Descending
+                Else
+                    SortOrder = System.Windows.Forms.SortOrder.Ascending
+                End If
+            Else
+                ' New column. Sort ascending.
+                SortOrder = System.Windows.Forms.SortOrder.Ascending
+            End If
+
+            ' Remove the old sort indicator.
+            m_SortingColumn.Text = _
+                m_SortingColumn.Text.Substring(2)
+        End If
+
+        ' Save the new sorting column.
+        m_SortingColumn = new_sorting_column
+
+        ' Display the new sort order.
+        If (SortOrder = System.Windows.Forms.SortOrder.Ascending) Then
+            m_SortingColumn.Text = "> " & m_SortingColumn.Text
+        Else
+            m_SortingColumn.Text = "< " & m_SortingColumn.Text
+        End If
+
+        ' Create a comparer.
+        lstModList.ListViewItemSorter = New ListViewComparer(e.Column, SortOrder)
+
+        ' Sort.
+        lstModList.Sort()
+    End Sub
+    Private Sub lstModList_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        ' The placeholder image is shown before the slower reads below.
+        picModScren.Image = System.Drawing.Bitmap.FromFile(ApplicationPath & "\load.bmp")
+        Me.Cursor = Cursors.WaitCursor
+        ' States are re-read on every selection so the install check sees the current state files.
+        ReadModStates()
+        ' Without the database, the detail fields keep the previous selection's values.
+        If System.IO.File.Exists(ApplicationPath & "\" & DBFile) = True Then
+            RefreshModStats()
+        End If
+        DontInstallSame()
+        ShowReadme()
+        Me.Cursor = Cursors.Default
+    End Sub
+    ''' <summary>
+    ''' With no selection this returns the literal "Error", which DontInstallSame compares against
+    ''' the states like any title.
+    ''' </summary>
+    Public Function lstModListAskSelectedItem() As String
+        Try
+            If lstModList.SelectedIndices.Count > 0 Then
+                Return lstModList.SelectedItems(0).Text
+            Else
+                Return "Error"
+            End If
+        Catch
+            Return "Error"
+        End Try
+    End Function
+    ''' <summary>
+    ''' Per installed game: a missing file or entry gives strOriginal and a fresh state file; any
+    ''' other exception gives strOriginal without writing. Games not installed keep their previous
+    ''' value.
+    ''' </summary>
+    Public Sub ReadModStates()
+        If bTR1Installed = True Then
+            Try
+                mstateTR1 = XMLFiles.ReadSingleEntry(cfgTR1Path & "\" & StateFile, "Application", ApplicationName, "State")
+                If mstateTR1 = "NoFile" Or mstateTR1 = "NoEntry" Then
+                    mstateTR1 = strOriginal
+                    WriteEmptyModStateFiles(cfgTR1Path & "\" & StateFile)
+                End If
+            Catch ex As Exception
+                mstateTR1 = strOriginal
+            End Try
+        End If
+        If bTR2Installed = True Then
+            Try
+                mstateTR2 = XMLFiles.ReadSingleEntry(cfgTR2Path & "\" & StateFile, "Application", ApplicationName, "State")
+                If mstateTR2 = "NoFile" Or mstateTR2 = "NoEntry" Then
+                    mstateTR2 = strOriginal
+                    WriteEmptyModStateFiles(cfgTR2Path & "\" & StateFile)
+                End If
+            Catch ex As Exception
+                mstateTR2 = strOriginal
+            End Try
+        End If
+        If bTR3Installed = True Then
+            Try
+                mstateTR3 = XMLFiles.ReadSingleEntry(cfgTR3Path & "\" & StateFile, "Application", ApplicationName, "State")
+                If mstateTR3 = "NoFile" Or mstateTR3 = "NoEntry" Then
+                    mstateTR3 = strOriginal
+                    WriteEmptyModStateFiles(cfgTR3Path & "\" & StateFile)
+                End If
+            Catch ex As Exception
+                mstateTR3 = strOriginal
+            End Try
+        End If
+        If bTR4Installed = True Then
+            Try
+                mstateTR4 = XMLFiles.ReadSingleEntry(cfgTR4Path & "\" & StateFile, "Application", ApplicationName, "State")
+                If mstateTR4 = "NoFile" Or mstateTR4 = "NoEntry" Then
+                    mstateTR4 = strOriginal
+                    WriteEmptyModStateFiles(cfgTR4Path & "\" & StateFile)
+                End If
+            Catch ex As Exception
+                mstateTR4 = strOriginal
+            End Try
+        End If
+        If bTR5Installed = True Then
+            Try
+                mstateTR5 = XMLFiles.ReadSingleEntry(cfgTR5Path & "\" & StateFile, "Application", ApplicationName, "State")
+                If mstateTR5 = "NoFile" Or mstateTR5 = "NoEntry" Then
+                    mstateTR5 = strOriginal
+                    WriteEmptyModStateFiles(cfgTR5Path & "\" & StateFile)
+                End If
+            Catch ex As Exception
+                mstateTR5 = strOriginal
+            End Try
+        End If
+    End Sub
+    ''' <summary>
+    ''' Writes Entries/ModState with an Application attribute and a State element holding
+    ''' strOriginal, the shape ReadModStates reads back. An existing file is overwritten. On failure
+    ''' only a message box is shown.
+    ''' </summary>
+    Public Function WriteEmptyModStateFiles(ByVal File As String) As Boolean
+        Try
+            Dim writer As New XmlTextWriter(File, System.Text.Encoding.UTF8)
+            With writer
+                .Formatting = Formatting.Indented
+                .Indentation = 2
+                .WriteStartDocument()
+                .WriteStartElement("Entries")
+                .WriteStartElement("ModState")
+                .WriteAttributeString("Application", ApplicationName)
+                .WriteElementString("State", strOriginal)
+                .WriteEndElement()
+                .WriteEndElement()
+                .WriteEndDocument()
+                .Close()
+            End With
+        Catch ex As Exception
+            MessageBox.Show(strSavingModStateFileFailed, strError, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Function
+    Public Sub RefreshModStats()
+        Dim iLevelCount As Integer
+        'Leere alles aus 
+        Dim doc As New System.Xml.XmlDocument
+        lblModName.Text = ""
+        lblAuthorText.Text = ""
+        lblFileNameText.Text = ""
+        chkNewMusic.Checked = False
+        chkNewMovies.Checked = False
+        chkNGLevel.Checked = False
+        chkNewExe.Checked = False
+        chkFinished.Checked = False
+        dudRating.Text = ""
+        lblLastPlayText.Text = ""
+        lblFolderText.Text = ""
+        wbReadmeView.Visible = False
+        rtbReadmeView.Visible = False
+        rtbReadmeView.Clear()
+
+        Try
+            ' With no resolver, Load fetches no external resources the file refers to.
+            doc.XmlResolver = Nothing
+            doc.Load(ApplicationPath & "\" & DBFile)
+            For Each objNode As System.Xml.XmlNode In doc.DocumentElement
+                For Each ChildNode As Xml.XmlNode In objNode.ChildNodes
+                    Try
+                        ' An entry without a Title attribute throws here and is skipped child by
+                        ' child. If several entries share the title, the later values win.
+                        If objNode.Attributes("Title").Value = lstModListAskSelectedItem() Then
+                            Select Case ChildNode.Name
+                                Case "Title"
+                                    lblModName.Text = ChildNode.InnerXml
+                                Case "Autor"
+                                    lblAuthorText.Text = ChildNode.InnerXml
+                                Case "FileName"
+                                    lblFileNameText.Text = ChildNode.InnerXml
+                                Case "LevelCount"
+                                    ' The text is converted implicitly: LevelCount must be numeric
+                                    ' and the flags "True" or "False". A bad value throws, and
+                                    ' only that field is skipped.
+                                    iLevelCount = ChildNode.InnerXml
+                                Case "NewMusic"
+                                    chkNewMusic.Checked = ChildNode.InnerXml
+                                Case "NewVideos"
+                                    chkNewMovies.Checked = ChildNode.InnerXml
+                                Case "NGLEengineLevel"
+                                    chkNGLevel.Checked = ChildNode.InnerXml
+                                Case "NewExe"
+                                    chkNewExe.Checked = ChildNode.InnerXml
+                                Case "Finished"
+                                    chkFinished.Checked = ChildNode.InnerXml
+                                Case "ModScore"
+                                    dudRating.Text = ChildNode.InnerXml
+                                Case "LastPlayed"
+                                    lblLastPlayText.Text = ChildNode.InnerXml
+                            End Select
+                        End If
+                    Catch ex As Exception
+                    End Try
+                Next
+            Next
+            doc.Save(ApplicationPath & "\" & DBFile)
+        Catch ex As Exception
+        End Try
+        ' E.g. LevelCount 3 shows "Name (3 " & strLevels & ")". A missing count stays 0, and 0 or
+        ' 1 adds nothing.
+        If iLevelCount > 1 Then
+            lblModName.Text = lblModName.Text + " (" & iLevelCount & " " & strLevels & ")"
+        End If
+
+        Try
+            ' Remove is only enabled for archives in cfgModPath. A match in strMoreModPaths only
+            ' fills the folder label. With no match the label stays empty from the reset above.
+            If System.IO.File.Exists(cfgModPath & "\" & lblFileNameText.Text) = True Then
+                lblFolderText.Text = ReduceTextLenght(cfgModPath, 40)
+                cmdRemove.Enabled = True
+            Else
+                cmdRemove.Enabled = False
+                Dim iCount As Integer
+                For iCount = 0 To strMoreModPaths.GetLength(0) - 1
+                    If System.IO.File.Exists(strMoreModPaths(iCount) & "\" & lblFileNameText.Text) = True Then
+                        lblFolderText.Text = ReduceTextLenght(strMoreModPaths(iCount), 40)
+                        Exit For
+                    End If
+                Next
+            End If
+        Catch ex As Exception
+        End Try
+    End Sub
+    ''' <summary>
+    ''' Returns False when installing is blocked. cmdStart is always enabled here.
+    ''' </summary>
+    Public Function DontInstallSame() As Boolean
+        Dim bAllowInstallTR4 As Boolean
+        bAllowInstallTR4 = True
+        cmdInstall.Enabled = True
+        cmdStart.Enabled = True
+        ' Blocks reinstalling a level already installed for any of the five games.
+        If mstateTR1 = lstModListAskSelectedItem() _
+          Or mstateTR2 = lstModListAskSelectedItem() _
+          Or mstateTR3 = lstModListAskSelectedItem() _
+          Or mstateTR4 = lstModListAskSelectedItem() _
+        Or mstateTR5 = lstModListAskSelectedItem() Then
+            cmdInstall.Enabled = False
+            bAllowInstallTR4 = False
+        End If
+        ' And binds tighter than Or, so each line is its own pair: the game still runs its
+        ' original and the selected entry is that game's original entry. That entry's text is a
+        ' leading space, strOriginal, then the title in parentheses, e.g. " " & strOriginal & " ("
+        ' & TitleTR4 & ")".
+        If mstateTR4 = strOriginal And lstModListAskSelectedItem() = " " & strOriginal & " (" & TitleTR4 & ")" _
+          Or mstateTR1 = strOriginal And lstModListAskSelectedItem() = " " & strOriginal & " (" & TitleTR1 & ")" _
+          Or mstateTR2 = strOriginal And lstModListAskSelectedItem() = " " & strOriginal & " (" & TitleTR2 & ")" _
+          Or mstateTR3 = strOriginal And lstModListAskSelectedItem() = " " & strOriginal & " (" & TitleTR3 & ")" _
+          Or mstateTR5 = strOriginal And lstModListAskSelectedItem() = " " & strOriginal & " (" & TitleTR5 & ")" Then
+            cmdInstall.Enabled = False
+            bAllowInstallTR4 = False
+        End If
+        Return bAllowInstallTR4
+    End Function
+#End Region
+
+    Friend WithEvents lstModList As System.Windows.Forms.ListView
+    Friend WithEvents lblTR1InstalledMod As System.Windows.Forms.Label
+    Friend WithEvents lblTR2InstalledMod As System.Windows.Forms.Label
+    Friend WithEvents lblTR3InstalledMod As System.Windows.Forms.Label
+    Friend WithEvents lblTR4InstalledMod As System.Windows.Forms.Label
+    Friend WithEvents lblTR5InstalledMod As System.Windows.Forms.Label
+    Friend WithEvents wbReadmeView As System.Windows.Forms.WebBrowser
+    Friend WithEvents cmdStart As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdInstall As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdRemove As System.Windows.Forms.ToolStripButton
+    Friend WithEvents rtbReadmeView As System.Windows.Forms.RichTextBox
+    Friend WithEvents lblModName As System.Windows.Forms.Label
+    Friend WithEvents picModScren As System.Windows.Forms.PictureBox
+    Friend WithEvents chkFinished As System.Windows.Forms.CheckBox
+    Friend WithEvents dudRating As System.Windows.Forms.DomainUpDown
+    Friend WithEvents chkNewMovies As System.Windows.Forms.CheckBox
+    Friend WithEvents chkNewMusic As System.Windows.Forms.CheckBox
+    Friend WithEvents lblAuthorText As System.Windows.Forms.Label
+    Friend WithEvents lblFileNameText As System.Windows.Forms.Label
+    Friend WithEvents lblFolderText As System.Windows.Forms.Label
+    Friend WithEvents lblLastPlayText As System.Windows.Forms.Label
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents ToolTip2 As System.Windows.Forms.ToolTip
+    Friend WithEvents ToolTip3 As System.Windows.Forms.ToolTip
+    Friend WithEvents ToolTip4 As System.Windows.Forms.ToolTip
+    Friend WithEvents ToolTip5 As System.Windows.Forms.ToolTip
+    Friend WithEvents StrVolEffToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents chkNGLevel As System.Windows.Forms.CheckBox
+    Friend WithEvents chkNewExe As System.Windows.Forms.CheckBox
+
+End Class
