@@ -78,6 +78,9 @@ Partial Public Class main
                 Case 4
                     Dim strDBEntry As String = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & DBFile, "Title", mstateTR4, "FileName")
                     Dim ariFiles() As String = Directory.GetFiles(cfgTR4Path, "savegame.*")
+                    If strDBEntry = "NoEntry" Then
+                        strDBEntry = mstateTR4
+                    End If
                     ' This game can also keep saves in a save subfolder; files there alone are
                     ' enough to make the archive.
                     If Directory.Exists(cfgTR4Path & "\save") Then
@@ -89,9 +92,6 @@ Partial Public Class main
                         If ariFiles.GetLength(0) > 0 Then
                             ZipFiles.ZipSaves(cfgTR4Path & "\allsaves\" & strDBEntry & ".zip", cfgTR4Path, "savegame.*")
                         End If
-                    End If
-                    If strDBEntry = "NoEntry" Then
-                        strDBEntry = mstateTR4
                     End If
                     cfgDoPath = cfgTR4Path
                 Case 5
@@ -134,6 +134,9 @@ Partial Public Class main
                 Case " " & strOriginal & " (" & TitleTR4 & ")"
                     Dim strDBEntry As String = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & DBFile, "Title", mstateTR4, "FileName")
                     Dim ariFiles() As String = Directory.GetFiles(cfgTR4Path, "savegame.*")
+                    If strDBEntry = "NoEntry" Then
+                        strDBEntry = mstateTR4
+                    End If
                     If Directory.Exists(cfgTR4Path & "\save") Then
                         Dim ariFiles2() As String = Directory.GetFiles(cfgTR4Path & "\save", "*.*")
                         If ariFiles.GetLength(0) > 0 Or ariFiles2.GetLength(0) > 0 Then
@@ -143,9 +146,6 @@ Partial Public Class main
                         If ariFiles.GetLength(0) > 0 Then
                             ZipFiles.ZipSaves(cfgTR4Path & "\allsaves\" & strDBEntry & ".zip", cfgTR4Path, "savegame.*")
                         End If
-                    End If
-                    If strDBEntry = "NoEntry" Then
-                        strDBEntry = mstateTR4
                     End If
                     cfgDoPath = cfgTR4Path
                 Case " " & strOriginal & " (" & TitleTR5 & ")"
@@ -485,6 +485,142 @@ Partial Public Class main
             Return False
         End Try
     End Function
+
+    ''' <summary>
+    ''' Lists the entries of an archive nested in the package into the state file, by the rules of
+    ''' the outer loop, numbered on from counter. Returns the number last written.
+    ''' </summary>
+    Public Function BackUpOriginalFiles(ByVal zipFile As String, ByVal writer As Xml.XmlTextWriter, ByVal counter As Integer) As Integer
+        Dim NestedZip As New Zip.ZipInputStream(File.OpenRead(zipFile))
+        Dim ZipEnt As Zip.ZipEntry = NestedZip.GetNextEntry
+        While ZipEnt IsNot Nothing
+            counter += 1
+            Dim strEntry As String = ZipEnt.ToString
+            Dim strName As String = Path.GetFileName(ZipEnt.ToString)
+            If strEntry.ToLower.EndsWith("effects.bin") Or strEntry.ToLower.EndsWith("script.dat") Or strEntry.ToLower.EndsWith("bass.dll") Or strEntry.ToLower.EndsWith("script2.dat") Or strEntry.ToLower.EndsWith("string2.dat") Or strEntry.ToLower.EndsWith("strings2.dat") Or strEntry.ToLower.EndsWith(".zip") Or strEntry.ToLower.EndsWith(TR4exe) _
+                Or strEntry.ToLower.EndsWith("objects.h") Or strEntry.ToLower.EndsWith(DefaultImage) Or strEntry.ToLower.EndsWith("tombpc.1") Or strEntry.ToLower.EndsWith("tombpc.2") Or strEntry.ToLower.EndsWith("data.bin") Or strEntry.ToLower.EndsWith("german.dat") Or strEntry.ToLower.EndsWith("tomb_nextgeneration.dll") _
+                Or strEntry.ToLower.EndsWith("madplay.exe") Or strEntry.ToLower.EndsWith("start_me.exe") Or strEntry.ToLower.EndsWith("english.dat") Then
+                strEntry = strName
+            End If
+            If strEntry.ToLower.EndsWith(".wav") And strEntry.ToLower.Contains("samples/") Then strEntry = "sound\samples\" & strName
+            If strEntry.ToLower.EndsWith(".wav") Or strEntry.ToLower.EndsWith(".ogg") Or strEntry.ToLower.EndsWith(".mp3") Then strEntry = "audio\" & strName
+            If strEntry.ToLower.EndsWith(".bik") Then strEntry = "FMV\" & strName
+            If strEntry.ToLower.EndsWith(".phd") Or strEntry.ToLower.EndsWith(".tr2") Or strEntry.ToLower.EndsWith(".tr4") Or strEntry.ToLower.EndsWith("uklogo.pak") Or strEntry.ToLower.EndsWith("main.sfx") Or strEntry.ToLower.EndsWith("tombpc.dat") Or strEntry.ToLower.EndsWith(".trc") Then strEntry = "data\" & strName
+            If strEntry.ToLower.EndsWith(".cd") Or strEntry.ToLower.EndsWith(".lar") Or strEntry.ToLower.EndsWith(".raw") Or strEntry.ToLower.EndsWith(".sam") Or strEntry.ToLower.EndsWith(".sfx") Or strEntry.ToLower.EndsWith("font.pc") Or strEntry.ToLower.EndsWith(".swd") Or strEntry.ToLower.EndsWith(".tom") Or strEntry.ToLower.EndsWith(".wad") Or strEntry.ToLower.EndsWith(".was") Then strEntry = "graphics\wads\" & strName
+            writer.WriteElementString("File" & counter, strEntry)
+            If strEntry.ToLower.EndsWith(".mp3") Or strEntry.ToLower.EndsWith(".ogg") Then
+                If strEntry.ToLower.EndsWith(".ogg") Then bFoundOGG = True
+                If strEntry.ToLower.EndsWith(".mp3") Then bFoundMP3 = True
+                counter += 1
+                writer.WriteElementString("File" & counter, "audio\" & Path.GetFileNameWithoutExtension(strName) & ".wav")
+            End If
+            If strEntry.ToLower.EndsWith("bass.dll") Then bFoundBass = True
+            If strEntry.ToLower.EndsWith("script.dat") Then bFoundScript = True
+            If strEntry.ToLower.EndsWith(".tom") Then
+                counter += 1
+                writer.WriteElementString("File" & counter, "data\" & Path.GetFileNameWithoutExtension(strName) & ".tr4")
+                bFoundTOM = True
+            End If
+            ZipEnt = NestedZip.GetNextEntry
+        End While
+        NestedZip.Close()
+        Return counter
+    End Function
+
+    ''' <summary>
+    ''' Extracts the selected entry's archive, when it lies in strPath, and its additional audio
+    ''' archive into cfgDoPath. An Original row has no archive, so nothing is extracted for it.
+    ''' </summary>
+    Public Function InstallModFiles(ByVal strPath As String) As Boolean
+        Dim strDatafile As String = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & DBFile, "Title", lstModListAskSelectedItem(), "FileName")
+        If Not File.Exists(strPath & "\" & strDatafile) Then Return False
+        ZipFiles.UnzipFile(strPath & "\" & strDatafile, cfgDoPath)
+        Dim strExtraDatafile As String = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & DBFile, "Title", lstModListAskSelectedItem(), "AdditionalAudioFile")
+        If File.Exists(strExtraDatafile) Then ZipFiles.UnzipFile(strExtraDatafile, cfgDoPath)
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Brings the files that UnzipFile put under misc\&lt;strLang&gt;\ and audio\&lt;strLang&gt;\ to where the
+    ''' game reads them: the language's .dat becomes &lt;strEngLang&gt;.dat (the &lt;strEngLang&gt;.dat itself
+    ''' where the language has none), the other files go into the game folder and the audio into audio\.
+    ''' </summary>
+    Public Sub LanguageSpecific()
+        Dim strMisc As String = cfgDoPath & "\misc\" & strLang
+        If Directory.Exists(strMisc) Then
+            For Each strFile As String In Directory.GetFiles(strMisc)
+                File.Copy(strFile, cfgDoPath & "\" & Path.GetFileName(strFile), True)
+            Next
+            If File.Exists(strMisc & "\" & strLang & ".dat") Then File.Copy(strMisc & "\" & strLang & ".dat", cfgDoPath & "\" & strEngLang & ".dat", True)
+            Directory.Delete(strMisc, True)
+            If Directory.GetFileSystemEntries(cfgDoPath & "\misc").Length = 0 Then Directory.Delete(cfgDoPath & "\misc")
+        End If
+        If Directory.Exists(cfgDoPath & "\audio\" & strLang) Then
+            For Each strFile As String In Directory.GetFiles(cfgDoPath & "\audio\" & strLang)
+                File.Copy(strFile, cfgDoPath & "\audio\" & Path.GetFileName(strFile), True)
+            Next
+            Directory.Delete(cfgDoPath & "\audio\" & strLang, True)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Decodes the package's .mp3 and .ogg music in audio\ to the .wav files that the state file lists,
+    ''' with madplay and oggdec, unless the package brought its own bass.dll to play them.
+    ''' </summary>
+    Public Sub ConvertMP3()
+        If Not (bFoundMP3 Or bFoundOGG) Or bFoundBass Then Exit Sub
+        For Each strFile As String In Directory.GetFiles(cfgDoPath & "\audio")
+            Dim strName As String = Path.GetFileName(strFile)
+            Dim strWav As String = Path.GetFileNameWithoutExtension(strFile) & ".wav"
+            Progress.lblProgressFile.Text = strName
+            Progress.Refresh()
+            If strName.ToLower.EndsWith(".mp3") Then RunTool("madplay", "-o ""wave:" & strWav & """ """ & strName & """", cfgDoPath & "\audio")
+            If strName.ToLower.EndsWith(".ogg") Then RunTool("oggdec", "-o """ & strWav & """ """ & strName & """", cfgDoPath & "\audio")
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Turns each graphics\wads\&lt;name&gt;.tom into data\&lt;name&gt;.tr4 with the level editor's converter
+    ''' tom2pc.exe in the game folder.
+    ''' </summary>
+    Public Sub ConvertTOM()
+        If Not bFoundTOM Then Exit Sub
+        For Each strFile As String In Directory.GetFiles(cfgDoPath & "\graphics\wads", "*.tom")
+            Progress.lblProgressFile.Text = Path.GetFileName(strFile)
+            Progress.Refresh()
+            RunTool(cfgDoPath & "\tom2pc.exe", """graphics\wads\" & Path.GetFileName(strFile) & """", cfgDoPath)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Runs a program in strFolder and waits for it. A program that is missing or fails leaves its
+    ''' file unconverted.
+    ''' </summary>
+    Private Sub RunTool(ByVal strProgram As String, ByVal strArguments As String, ByVal strFolder As String)
+        Try
+            Dim psi As New ProcessStartInfo(strProgram, strArguments)
+            psi.WorkingDirectory = strFolder
+            psi.UseShellExecute = False
+            Process.Start(psi).WaitForExit()
+        Catch
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The reverse of ZipSaves for the entry just installed: its allsaves\&lt;name&gt;.zip goes back into
+    ''' cfgDoPath and allsaves\p_&lt;name&gt;.zip into its save folder, the name taken as ZipSaves takes it.
+    ''' </summary>
+    Public Sub RestoreSaveGames()
+        Dim strState As String = XMLFiles.ReadSingleEntry(cfgDoPath & "\" & StateFile, "Application", ApplicationName, "State")
+        Dim strDBEntry As String = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & DBFile, "Title", strState, "FileName")
+        If strDBEntry = "NoEntry" Then
+            strDBEntry = strState
+        End If
+        ZipFiles.UnzipSingleFile(cfgDoPath & "\allsaves\" & strDBEntry & ".zip", cfgDoPath, "")
+        If File.Exists(cfgDoPath & "\allsaves\p_" & strDBEntry & ".zip") Then
+            ZipFiles.UnzipSingleFile(cfgDoPath & "\allsaves\p_" & strDBEntry & ".zip", cfgDoPath & "\save", "")
+        End If
+    End Sub
 #End Region
 
 #End Region

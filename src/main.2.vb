@@ -51,7 +51,7 @@ Partial Public Class main
             Try
                 ' The placeholder preview is set before the old temp folders are removed and the
                 ' new package is unpacked.
-                picModScren.Image = System.Drawing.Image.FromFile(ApplicationPath & "\load.bmp")
+                picModScren.Image = System.Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(ApplicationPath & "\load.bmp")))
 
                 'Aufräumen. Löschen von Dateien aus einer evtl. vorherigen Suche
                 IO.Directory.Delete(TempPath, True)
@@ -181,12 +181,12 @@ Partial Public Class main
                     Catch
                     End Try
 
-                    picModScren.Image = System.Drawing.Image.FromFile(TempImgPath & "\" & lstModListAskSelectedItem() & ".bmp")
+                    picModScren.Image = System.Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(TempImgPath & "\" & lstModListAskSelectedItem() & ".bmp")))
                 Else
-                    picModScren.Image = System.Drawing.Image.FromFile(ApplicationPath & "\load.bmp")
+                    picModScren.Image = System.Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(ApplicationPath & "\load.bmp")))
                 End If
             Catch ex As Exception
-                picModScren.Image = System.Drawing.Image.FromFile(ApplicationPath & "\load.bmp")
+                picModScren.Image = System.Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(ApplicationPath & "\load.bmp")))
             End Try
 
         Else
@@ -272,11 +272,11 @@ Partial Public Class main
 
 #End Region
 
-    Private Sub cmdSettings_Click_1(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmdSettings_Click_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSettings.Click
         Setup.Show()
     End Sub
 
-    Private Sub cmdInstall_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdInstall_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdInstall.Click
         Dim i As Integer
         ' In VB, comparing Nothing with "Error" treats Nothing as an empty string, so the first
         ' test does not throw.
@@ -381,5 +381,107 @@ Partial Public Class main
         lblTR4InstalledMod.Text = TitleShortTR4 & ": " & mstateTR4
         lblTR5InstalledMod.Text = TitleShortTR5 & ": " & mstateTR5
     End Sub
+
+#Region "Toolbar and Extras"
+
+    ''' <summary>
+    ''' The folder of game 1 to 5.
+    ''' </summary>
+    Private Function GamePath(ByVal iGame As Integer) As String
+        Return New String() {"", cfgTR1Path, cfgTR2Path, cfgTR3Path, cfgTR4Path, cfgTR5Path}(iGame)
+    End Function
+
+    ''' <summary>
+    ''' The executable that Setup checks for game 1 to 5: for the second game tomb2.exe, else t2gold.exe.
+    ''' </summary>
+    Private Function GameExe(ByVal iGame As Integer) As String
+        If iGame = 2 AndAlso Not IO.File.Exists(cfgTR2Path & "\tomb2.exe") Then Return cfgTR2Path & "\t2gold.exe"
+        Return GamePath(iGame) & "\" & New String() {"", "tomb.exe", "tomb2.exe", "tomb3.exe", "tomb4.exe", "PCtomb5.exe"}(iGame)
+    End Function
+
+    Private Sub StartGame(ByVal iGame As Integer, ByVal strArguments As String)
+        Process.Start(New ProcessStartInfo(GameExe(iGame), strArguments) With {.WorkingDirectory = GamePath(iGame), .UseShellExecute = False})
+    End Sub
+
+    ''' <summary>
+    ''' The game of the selected row: the Game of its entry, or the game of an Original row; 0 for none.
+    ''' </summary>
+    Private Function SelectedGame() As Integer
+        Dim strGame As String = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & DBFile, "Title", lstModListAskSelectedItem(), "Game")
+        If IsNumeric(strGame) Then Return CInt(strGame)
+        Dim strTitles() As String = {TitleTR1, TitleTR2, TitleTR3, TitleTR4, TitleTR5}
+        For i As Integer = 0 To 4
+            If lstModListAskSelectedItem() = " " & strOriginal & " (" & strTitles(i) & ")" Then Return i + 1
+        Next
+        Return 0
+    End Function
+
+    Private Sub cmdStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdStart.Click
+        If SelectedGame() = 0 Then Exit Sub
+        ' A selection that is not installed yet is installed first.
+        If cmdInstall.Enabled Then cmdInstall_Click(sender, e)
+        XMLFiles.WriteSingleEntry(ApplicationPath & "\" & DBFile, "Title", lstModListAskSelectedItem(), "LastPlayed", Now.ToString)
+        RefreshModStats()
+        StartGame(SelectedGame(), "")
+    End Sub
+
+    Private Sub cmdAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAdd.Click
+        OpenFileDialog1.FileName = ""
+        OpenFileDialog1.Filter = "*.zip|*.zip"
+        If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
+            IO.Directory.CreateDirectory(cfgModPath)
+            IO.File.Copy(OpenFileDialog1.FileName, cfgModPath & "\" & IO.Path.GetFileName(OpenFileDialog1.FileName), True)
+            Restart(sender, e)
+        End If
+    End Sub
+
+    Private Sub cmdRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRemove.Click
+        IO.File.Delete(cfgModPath & "\" & lblFileNameText.Text)
+        XMLFiles.RemoveModDBEntry(ApplicationPath & "\" & DBFile, "Title", lstModListAskSelectedItem())
+        Restart(sender, e)
+    End Sub
+
+    ''' <summary>
+    ''' Stores the two details a user can change, finished and rating, and shows them in the row.
+    ''' </summary>
+    Private Sub cmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSave.Click
+        If XMLFiles.WriteSingleEntry(ApplicationPath & "\" & DBFile, "Title", lstModListAskSelectedItem(), "Finished", CStr(chkFinished.Checked)) = "Written" Then
+            XMLFiles.WriteSingleEntry(ApplicationPath & "\" & DBFile, "Title", lstModListAskSelectedItem(), "ModScore", dudRating.Text)
+            lstModList.SelectedItems(0).SubItems(5).Text = CStr(chkFinished.Checked)
+            lstModList.SelectedItems(0).SubItems(6).Text = dudRating.Text
+        End If
+    End Sub
+
+    Private Sub cmdWWW_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdWWW.Click
+        Process.Start(XMLFiles.ReadSingleEntry(ApplicationPath & "\" & SelLngFile, "element", "strWWW", "translated"))
+    End Sub
+
+    Private Sub tmiAddAudioPackage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmiAddAudioPackage.Click
+        strSelectedMod = lstModListAskSelectedItem()
+        Using dlg As New AddAudioPackage
+            dlg.ShowDialog(Me)
+        End Using
+    End Sub
+
+    Private Sub tmiRenameTitleAuthor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmiRenameTitleAuthor.Click
+        strSelectedMod = lstModListAskSelectedItem()
+        Using dlg As New RenameTitleAuthor
+            dlg.ShowDialog(Me)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Opens the game's own setup.
+    ''' </summary>
+    Private Sub GameSetup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StrTR2Setup.Click, strTR3Setup.Click, strTR4Setup.Click, strTR5Setup.Click
+        StartGame(Array.IndexOf(New Object() {Nothing, Nothing, StrTR2Setup, strTR3Setup, strTR4Setup, strTR5Setup}, sender), "-setup")
+    End Sub
+
+    Private Sub StrVolEffToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StrVolEffToolStripMenuItem.Click
+        StrVolEffToolStripMenuItem.Checked = Not StrVolEffToolStripMenuItem.Checked
+        Microsoft.Win32.Registry.CurrentUser.CreateSubKey(TR4SysReg).SetValue("Volumetric", If(StrVolEffToolStripMenuItem.Checked, 1, 0))
+    End Sub
+
+#End Region
 
 End Class

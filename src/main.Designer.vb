@@ -1,5 +1,16 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class main
     Inherits System.Windows.Forms.Form
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    Private components As System.ComponentModel.IContainer
 
     'ACHTUNG: Die folgende Prozedur ist f체r den Windows Form-Designer erforderlich.
     'Das Bearbeiten ist mit dem Windows Form-Designer m철glich.  
@@ -744,5 +755,43 @@ Partial Class main
         Me.PerformLayout()
 
     End Sub
+    Friend WithEvents slblTR1 As System.Windows.Forms.Label
+    Friend WithEvents slblTR2 As System.Windows.Forms.Label
+    Friend WithEvents slblTR3 As System.Windows.Forms.Label
+    Friend WithEvents slblTR4 As System.Windows.Forms.Label
+    Friend WithEvents TRGameIcons As System.Windows.Forms.ImageList
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents cmdSettings As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdAdd As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdWWW As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tssbExtras As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TR1ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TR2ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StrTR2Setup As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TR3ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents strTR3Setup As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TR4ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents strTR4Setup As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TR5ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents strTR5Setup As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents cName As System.Windows.Forms.ColumnHeader
+    Friend WithEvents cAutor As System.Windows.Forms.ColumnHeader
+    Friend WithEvents cSize As System.Windows.Forms.ColumnHeader
+    Friend WithEvents cFDate As System.Windows.Forms.ColumnHeader
+    Friend WithEvents cNLevels As System.Windows.Forms.ColumnHeader
+    Friend WithEvents cFinished As System.Windows.Forms.ColumnHeader
+    Friend WithEvents cModScore As System.Windows.Forms.ColumnHeader
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents cmdSave As System.Windows.Forms.Button
+    Friend WithEvents lblAuthor As System.Windows.Forms.Label
+    Friend WithEvents lblFileName As System.Windows.Forms.Label
+    Friend WithEvents lblFolder As System.Windows.Forms.Label
+    Friend WithEvents lblLastplay As System.Windows.Forms.Label
+    Friend WithEvents grpStats As System.Windows.Forms.GroupBox
+    Friend WithEvents lblRating As System.Windows.Forms.Label
 
 End Class

@@ -41,6 +41,242 @@ Partial Public Class main
     Public strNotInstalled As String
     Public strOriginal As String
     Public strSavingModStateFileFailed As String
+    Public SelLngFile As String
+    Public strSelectedMod As String
+
+#Region "Start"
+    ''' <summary>
+    ''' Reads settings.xml and the language file, brings the package database up to date with the
+    ''' archives of the levels folders and fills the list. Setup's OK and Restart run it again.
+    ''' </summary>
+    Public Sub MainForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ApplicationName = "TRModInstaller"
+        ApplicationPath = IO.Directory.GetCurrentDirectory
+        cfgTR1Path = ReadSetting("TR1Path", "")
+        cfgTR2Path = ReadSetting("TR2Path", "")
+        cfgTR3Path = ReadSetting("TR3Path", "")
+        cfgTR4Path = ReadSetting("TR4Path", "")
+        cfgTR5Path = ReadSetting("TR5Path", "")
+        cfgModPath = ReadSetting("ModPath", ApplicationPath & "\Levels")
+        ' Without a saved language Setup takes the one of the system, else English.
+        SelLngFile = ReadSetting("LngFile", "lng-" & Globalization.CultureInfo.CurrentUICulture.TwoLetterISOLanguageName & ".xml")
+        If Not IO.File.Exists(ApplicationPath & "\" & SelLngFile) Then SelLngFile = "lng-en.xml"
+        Dim lstMorePaths As New List(Of String)
+        Do Until ReadSetting("OtherModPaths_" & lstMorePaths.Count, "") = ""
+            lstMorePaths.Add(ReadSetting("OtherModPaths_" & lstMorePaths.Count, ""))
+        Loop
+        strMoreModPaths = lstMorePaths.ToArray
+        bTR1Installed = cfgTR1Path <> "" AndAlso IO.File.Exists(GameExe(1))
+        bTR2Installed = cfgTR2Path <> "" AndAlso IO.File.Exists(GameExe(2))
+        bTR3Installed = cfgTR3Path <> "" AndAlso IO.File.Exists(GameExe(3))
+        bTR4Installed = cfgTR4Path <> "" AndAlso IO.File.Exists(GameExe(4))
+        bTR5Installed = cfgTR5Path <> "" AndAlso IO.File.Exists(GameExe(5))
+        TempPath = ApplicationPath & "\Temp"
+        TempImgPath = ApplicationPath & "\TempImg"
+        DBFile = "mods_install.xml"
+        StateFile = "modstate.xml"
+        BckupFile = "modbackup.zip"
+
+        strError = ReadLng("strError")
+        strLevels = ReadLng("strLevels")
+        strNotInstalled = ReadLng("strNotInstalled")
+        strOriginal = ReadLng("strOriginal")
+        strSavingModStateFileFailed = ReadLng("strSavingModStateFileFailed")
+        strBackUpOriginalFiles = ReadLng("strBackUpOriginalFiles")
+        strBackUpSaves = ReadLng("strBackUpSaves")
+        strCleanup = ReadLng("strCleanup")
+        strConvertMP3 = ReadLng("strConvertMP3")
+        strConvertTOM = ReadLng("strConvertTOM")
+        strInstalling = ReadLng("strInstalling")
+        strLang = ReadLng("strLang")
+        strEngLang = ReadLng("strEngLang")
+        strNoCompatibleReadmeFiles = ReadLng("strNoCompatibleReadmeFiles")
+        strReadme = ReadLng("strReadme")
+        strRestoreOriginalFiles = ReadLng("strRestoreOriginalFiles")
+        strRestoreSaves = ReadLng("strRestoreSaves")
+        TitleTR1 = ReadLng("TitleTR1")
+        TitleTR2 = ReadLng("TitleTR2")
+        TitleTR3 = ReadLng("TitleTR3")
+        TitleTR4 = ReadLng("TitleTR4")
+        TitleTR5 = ReadLng("TitleTR5")
+        TitleShortTR1 = ReadLng("TitleShortTR1")
+        TitleShortTR2 = ReadLng("TitleShortTR2")
+        TitleShortTR3 = ReadLng("TitleShortTR3")
+        TitleShortTR4 = ReadLng("TitleShortTR4")
+        TitleShortTR5 = ReadLng("TitleShortTR5")
+
+        ' The element names are the designer texts.
+        Me.Text = ReadLng("frmTRModInstaller")
+        cmdStart.Text = ReadLng("cmdStart")
+        cmdStart.ToolTipText = cmdStart.Text
+        cmdInstall.Text = ReadLng("cmdInstall")
+        cmdSettings.Text = ReadLng("cmdSettings")
+        cmdAdd.Text = ReadLng("cmdAdd")
+        cmdRemove.Text = ReadLng("cmdRemove")
+        cmdWWW.Text = ReadLng("cmdWWW")
+        tssbExtras.Text = ReadLng("strExtras")
+        tmiAddAudioPackage.Text = ReadLng("strAddAudipPackage")
+        tmiRenameTitleAuthor.Text = ReadLng("strRenameTitleAuthor")
+        TR1ToolStripMenuItem.Text = TitleTR1
+        TR2ToolStripMenuItem.Text = TitleTR2
+        TR3ToolStripMenuItem.Text = TitleTR3
+        TR4ToolStripMenuItem.Text = TitleTR4
+        TR5ToolStripMenuItem.Text = TitleTR5
+        StrTR2Setup.Text = ReadLng("strTR2Setup")
+        strTR3Setup.Text = ReadLng("strTR3Setup")
+        strTR4Setup.Text = ReadLng("strTR4Setup")
+        strTR5Setup.Text = ReadLng("strTR5Setup")
+        StrVolEffToolStripMenuItem.Text = ReadLng("strVolEff")
+        cName.Text = ReadLng("cName")
+        cAutor.Text = ReadLng("cAutor")
+        cSize.Text = ReadLng("cSize")
+        cFDate.Text = ReadLng("cFDate")
+        cNLevels.Text = ReadLng("cNLevels")
+        cFinished.Text = ReadLng("cFinished")
+        cModScore.Text = ReadLng("cModScore")
+        cmdSave.Text = ReadLng("cmdSave")
+        lblAuthor.Text = ReadLng("lblAuthor")
+        lblFileName.Text = ReadLng("lblFileName")
+        lblFolder.Text = ReadLng("lblFolder")
+        lblLastplay.Text = ReadLng("lblLastplay")
+        chkFinished.Text = ReadLng("chkFinished")
+        grpStats.Text = ReadLng("grpStats")
+        chkNewExe.Text = ReadLng("chkNewExe")
+        chkNGLevel.Text = ReadLng("chkNGLevel")
+        lblRating.Text = ReadLng("lblRating")
+        chkNewMovies.Text = ReadLng("chkNewMovies")
+        chkNewMusic.Text = ReadLng("chkNewMusic")
+        StrTR2Setup.Enabled = bTR2Installed
+        strTR3Setup.Enabled = bTR3Installed
+        strTR4Setup.Enabled = bTR4Installed
+        strTR5Setup.Enabled = bTR5Installed
+
+        Me.Size = New Size(CInt(ReadSetting("FrmSizeX", CStr(Width))), CInt(ReadSetting("FrmSizeY", CStr(Height))))
+        For i As Integer = 0 To 5
+            WidthColumns(i).Width = CInt(ReadSetting("ColumnWith" & i, CStr(WidthColumns(i).Width)))
+        Next
+
+        ' Row images: the game of the row, 1 to 5, at index 0 to 4.
+        TRGameIcons.Images.AddRange(New Image() {My.Resources.tr00, My.Resources.tomb2, My.Resources.tomb3, My.Resources.tomb4, My.Resources.tomb5})
+        lstModList.SmallImageList = TRGameIcons
+        Dim bInstalled() As Boolean = {bTR1Installed, bTR2Installed, bTR3Installed, bTR4Installed, bTR5Installed}
+        Dim strTitles() As String = {TitleTR1, TitleTR2, TitleTR3, TitleTR4, TitleTR5}
+        For i As Integer = 0 To 4
+            If bInstalled(i) Then lstModList.Items.Add(" " & strOriginal & " (" & strTitles(i) & ")", i)
+        Next
+
+        XMLFiles.WriteEmptyFile(ApplicationPath & "\" & DBFile, "mods")
+        Dim doc As New XmlDocument
+        doc.XmlResolver = Nothing
+        doc.Load(ApplicationPath & "\" & DBFile)
+        For Each strFolder As String In New String() {cfgModPath}.Concat(strMoreModPaths)
+            If Not IO.Directory.Exists(strFolder) Then Continue For
+            For Each strZip As String In IO.Directory.GetFiles(strFolder, "*.zip")
+                ' An entry is found by its archive, since a rename changes its title.
+                Dim ModNode As XmlNode = doc.DocumentElement.ChildNodes.Cast(Of XmlNode).FirstOrDefault(Function(n) n("FileName") IsNot Nothing AndAlso n("FileName").InnerText = IO.Path.GetFileName(strZip))
+                If ModNode Is Nothing Then ModNode = PutModEntry(doc, strZip)
+                lstModList.Items.Add(ModNode.Attributes("Title").Value, CInt(ModNode("Game").InnerText) - 1).SubItems.AddRange(New String() { _
+                    ModNode("Autor").InnerText, Format(New IO.FileInfo(strZip).Length / 1048576, "0.0") & " MB", IO.File.GetLastWriteTime(strZip).ToShortDateString, _
+                    ModNode("LevelCount").InnerText, ModNode("Finished").InnerText, ModNode("ModScore").InnerText})
+            Next
+        Next
+        doc.Save(ApplicationPath & "\" & DBFile)
+
+        ' lvlindex.xml maps each title to its row, for ShowCurrentInstalled.
+        IO.Directory.CreateDirectory(TempPath)
+        Using writer As New XmlTextWriter(TempPath & "\lvlindex.xml", System.Text.Encoding.UTF8)
+            writer.WriteStartElement("Entries")
+            For Each item As ListViewItem In lstModList.Items
+                writer.WriteStartElement("Level")
+                writer.WriteAttributeString("Title", item.Text)
+                writer.WriteElementString("Index", CStr(item.Index))
+                writer.WriteEndElement()
+            Next
+            writer.WriteEndElement()
+        End Using
+        ShowCurrentInstalled()
+    End Sub
+
+    ''' <summary>
+    ''' The database entry of a package archive, from the names of its entries (those of nested
+    ''' archives too) by the rules that ZipFiles.UnzipFile installs them with.
+    ''' </summary>
+    Private Function PutModEntry(ByVal doc As XmlDocument, ByVal strZip As String) As XmlNode
+        Dim lstNames As New List(Of String)
+        Using zis As New ICSharpCode.SharpZipLib.Zip.ZipInputStream(IO.File.OpenRead(strZip))
+            ListZipEntries(zis, lstNames)
+        End Using
+        Dim iLevels As Integer = lstNames.Where(Function(n) {".phd", ".tr2", ".tr4", ".tom", ".trc"}.Contains(IO.Path.GetExtension(n))).Count
+        Dim iGame As Integer = 0
+        If lstNames.Any(Function(n) n.EndsWith(".phd")) Then iGame = 1
+        If lstNames.Any(Function(n) n.EndsWith(".tr2")) Then iGame = If(lstNames.Any(Function(n) n.EndsWith("tomb3.exe")), 3, 2)
+        If lstNames.Any(Function(n) n.EndsWith(".tr4") Or n.EndsWith(".tom")) Then iGame = 4
+        If lstNames.Any(Function(n) n.EndsWith(".trc")) Then iGame = 5
+        Dim strExe As String = IO.Path.GetFileName(GameExe(iGame)).ToLower
+        XMLFiles.PutModDBEntry( _
+            New String() {"Title", "FileName", "Title", "Autor", "FileName", "Game", "LevelCount", "NewMusic", "NewVideos", "NGLEengineLevel", "NewExe", "Finished", "ModScore", "LastPlayed", "AdditionalAudioFile"}, _
+            New String() {IO.Path.GetFileNameWithoutExtension(strZip), IO.Path.GetFileName(strZip), IO.Path.GetFileNameWithoutExtension(strZip), "", IO.Path.GetFileName(strZip), CStr(iGame), CStr(iLevels), _
+                CStr(lstNames.Any(Function(n) n.EndsWith(".mp3") Or n.EndsWith(".ogg") Or (n.EndsWith(".wav") And Not n.Contains("samples/")))), _
+                CStr(lstNames.Any(Function(n) n.EndsWith(".bik"))), CStr(lstNames.Any(Function(n) n.EndsWith("tomb_nextgeneration.dll"))), _
+                CStr(iGame > 0 AndAlso lstNames.Any(Function(n) n.EndsWith(strExe))), "False", "0", "", ""}, doc)
+        Return doc.DocumentElement.LastChild
+    End Function
+
+    Private Sub ListZipEntries(ByVal zis As ICSharpCode.SharpZipLib.Zip.ZipInputStream, ByVal lstNames As List(Of String))
+        Dim ze As ICSharpCode.SharpZipLib.Zip.ZipEntry = zis.GetNextEntry
+        Do Until ze Is Nothing
+            lstNames.Add(ze.Name.ToLower)
+            If ze.Name.ToLower.EndsWith(".zip") Then ListZipEntries(New ICSharpCode.SharpZipLib.Zip.ZipInputStream(zis) With {.IsStreamOwner = False}, lstNames)
+            ze = zis.GetNextEntry
+        Loop
+    End Sub
+
+    ''' <summary>
+    ''' The columns whose widths settings.xml keeps as ColumnWith0 to ColumnWith5.
+    ''' </summary>
+    Private Function WidthColumns() As ColumnHeader()
+        Return New ColumnHeader() {cName, cAutor, cSize, cFDate, cFinished, cModScore}
+    End Function
+
+    Private Sub main_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+        XMLFiles.WriteSingleEntry(ApplicationPath & "\settings.xml", "Application", ApplicationName, "FrmSizeX", CStr(Width))
+        XMLFiles.WriteSingleEntry(ApplicationPath & "\settings.xml", "Application", ApplicationName, "FrmSizeY", CStr(Height))
+        For i As Integer = 0 To 5
+            XMLFiles.WriteSingleEntry(ApplicationPath & "\settings.xml", "Application", ApplicationName, "ColumnWith" & i, CStr(WidthColumns(i).Width))
+        Next
+        If m_SortingColumn IsNot Nothing Then
+            XMLFiles.WriteSingleEntry(ApplicationPath & "\settings.xml", "Application", ApplicationName, "SortingColumnOrder", _
+                CStr(CInt(If(m_SortingColumn.Text.StartsWith("> "), SortOrder.Ascending, SortOrder.Descending))))
+        End If
+    End Sub
+
+    Public Sub Restart(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        lstModList.Items.Clear()
+        TRGameIcons.Images.Clear()
+        MainForm_Load(sender, e)
+    End Sub
+
+    ''' <summary>
+    ''' Shortens a text, most often a path, to its last iLength characters after "...".
+    ''' </summary>
+    Public Function ReduceTextLenght(ByVal strText As String, Optional ByVal iLength As Integer = 50) As String
+        If strText.Length <= iLength Then Return strText
+        Return "..." & strText.Substring(strText.Length - iLength + 3)
+    End Function
+
+    ''' <summary>
+    ''' A value of settings.xml, or strDefault where it has none.
+    ''' </summary>
+    Private Function ReadSetting(ByVal strEntry As String, ByVal strDefault As String) As String
+        Dim strValue As String = XMLFiles.ReadSingleEntry(ApplicationPath & "\settings.xml", "Application", ApplicationName, strEntry)
+        If strValue = "NoEntry" Or strValue = "NoFile" Or strValue = "" Then Return strDefault
+        Return strValue
+    End Function
+
+    Private Function ReadLng(ByVal strElement As String) As String
+        Return XMLFiles.ReadSingleEntry(ApplicationPath & "\" & SelLngFile, "element", strElement, "translated")
+    End Function
+#End Region
 
 #Region "ModStats"
     Public Sub ShowCurrentInstalled()
@@ -167,7 +403,7 @@ Partial Public Class main
     Private m_SortingColumn As ColumnHeader
     Private sort_order As System.Windows.Forms.SortOrder
     Private Sub lstModList_ColumnClick(ByVal sender As System.Object, _
-            ByVal e As System.Windows.Forms.ColumnClickEventArgs)
+            ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lstModList.ColumnClick
         ' Get the new sorting column.
         Dim new_sorting_column As ColumnHeader = lstModList.Columns(e.Column)
         ' Only the column index is stored here.
@@ -214,9 +450,9 @@ Partial Public Class main
         ' Sort.
         lstModList.Sort()
     End Sub
-    Private Sub lstModList_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub lstModList_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstModList.SelectedIndexChanged
         ' The placeholder image is shown before the slower reads below.
-        picModScren.Image = System.Drawing.Bitmap.FromFile(ApplicationPath & "\load.bmp")
+        picModScren.Image = System.Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(ApplicationPath & "\load.bmp")))
         Me.Cursor = Cursors.WaitCursor
         ' States are re-read on every selection so the install check sees the current state files.
         ReadModStates()
