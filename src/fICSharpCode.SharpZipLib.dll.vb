@@ -256,8 +256,8 @@ Public Class ZipFiles
     ''' </summary>
     Private Shared Function IsInsideFolder(ByVal strBase As String, ByVal strCandidate As String) As Boolean
         Dim strFullBase As String = Path.GetFullPath(strBase & "\")
-        ' The base must end in "\". Without it, C:\Game2\f would pass as inside C:\Game.
-        If Not strFullBase.EndsWith("\") Then strFullBase &= "\"
+        ' The base must end in a separator. Without it, C:\Game2\f would pass as inside C:\Game.
+        If Not strFullBase.EndsWith(Path.DirectorySeparatorChar) Then strFullBase &= Path.DirectorySeparatorChar
         Return Path.GetFullPath(strCandidate).StartsWith(strFullBase, StringComparison.OrdinalIgnoreCase)
     End Function
 End Class

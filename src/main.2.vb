@@ -453,7 +453,12 @@ Partial Public Class main
     End Sub
 
     Private Sub cmdWWW_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdWWW.Click
-        Process.Start(XMLFiles.ReadSingleEntry(ApplicationPath & "\" & SelLngFile, "element", "strWWW", "translated"))
+        ' Mono hands no web address on to the desktop's opener, so there the opener is started itself.
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            Process.Start("xdg-open", ReadLng("strWWW"))
+        Else
+            Process.Start(ReadLng("strWWW"))
+        End If
     End Sub
 
     Private Sub tmiAddAudioPackage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmiAddAudioPackage.Click
