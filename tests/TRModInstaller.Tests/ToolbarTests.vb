@@ -29,6 +29,8 @@ Public Class ToolbarTests
                                                         controls.OfType(Of ComboBox).First(Function(c) c.TabIndex = 1).Text = strPicked
                                                         controls.OfType(Of Button).First(Function(b) b.TabIndex = 4).PerformClick()
                                                     End Sub)
+            ' Mono's file dialog opens in the folder it kept last, which an earlier run has deleted.
+            frm.OpenFileDialog1.InitialDirectory = w.Root
             frm.cmdAdd.PerformClick()
             Assert.True(File.Exists(Path.Combine(w.Levels, "Picked.zip")))
             Assert.Contains("Picked", World.RowTexts(frm))
