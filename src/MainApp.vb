@@ -426,7 +426,7 @@ Partial Public Class main
                                 intCounter += 1
                                 Dim strEntry2 As String = ZipEnt2.ToString
 
-                                If strEntry2.ToLower.EndsWith(".wav") Or strEntry2.ToLower.EndsWith(".mp3") Then strEntry2 = "audio\" & Path.GetFileName(ZipEnt2.ToString)
+                                If strEntry2.ToLower.EndsWith(".wav") Or strEntry2.ToLower.EndsWith(".ogg") Or strEntry2.ToLower.EndsWith(".mp3") Then strEntry2 = "audio\" & Path.GetFileName(ZipEnt2.ToString)
                                 myXmlTextWriter.WriteElementString("File" & intCounter, strEntry2)
                                 If strEntry2.ToLower.EndsWith(".mp3") Or strEntry2.ToLower.EndsWith(".ogg") Then
                                     If strEntry2.ToLower.EndsWith(".mp3") Then bFoundMP3 = True

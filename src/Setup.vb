@@ -127,7 +127,7 @@ Public Class Setup
                     iColumnWith5 = "60"
                 End If
 
-                If iColumnOrder = "NoEntry" Or iColumnWith5 = "NoFile" Then
+                If iColumnOrder = "NoEntry" Or iColumnOrder = "NoFile" Then
                     iColumnOrder = "2"
                 End If
 

@@ -436,6 +436,7 @@ Partial Public Class main
     End Sub
 
     Private Sub cmdRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRemove.Click
+        If Not IO.File.Exists(cfgModPath & "\" & lblFileNameText.Text) Then Exit Sub
         IO.File.Delete(cfgModPath & "\" & lblFileNameText.Text)
         XMLFiles.RemoveModDBEntry(ApplicationPath & "\" & DBFile, "Title", lstModListAskSelectedItem())
         Restart(sender, e)

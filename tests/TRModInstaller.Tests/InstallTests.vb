@@ -112,4 +112,19 @@ Public Class InstallTests
             Assert.True(File.Exists(Path.Combine(w.Game, "audio", "music.wav")))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub EntriesThatLeadOutOfTheGameFolderAreNeitherWrittenNorRemoved()
+        Using w As New World
+            w.Package("Evil", "x/data/level.tr4", "L", "../escape.txt", "OUT")
+            Dim frm As main = w.OpenMain()
+            Install(frm, "Evil")
+            Assert.False(File.Exists(Path.Combine(w.Root, "escape.txt")))
+            Assert.Contains("File2=../escape.txt", w.StateFiles)
+            File.WriteAllText(Path.Combine(w.Root, "escape.txt"), "KEEP")
+            Install(frm, " Original (TR4)")
+            Assert.False(File.Exists(Path.Combine(w.Game, "data", "level.tr4")))
+            Assert.Equal("KEEP", File.ReadAllText(Path.Combine(w.Root, "escape.txt")))
+        End Using
+    End Sub
 End Class
