@@ -396,7 +396,7 @@ Partial Public Class main
     ''' </summary>
     Private Function GameExe(ByVal iGame As Integer) As String
         If iGame = 2 AndAlso Not IO.File.Exists(cfgTR2Path & "\tomb2.exe") Then Return cfgTR2Path & "\t2gold.exe"
-        Return GamePath(iGame) & "\" & New String() {"", "tomb.exe", "tomb2.exe", "tomb3.exe", "tomb4.exe", "PCtomb5.exe"}(iGame)
+        Return GamePath(iGame) & "\" & New String() {"", "tomb.exe", "tomb2.exe", "tomb3.exe", TR4exe, "PCtomb5.exe"}(iGame)
     End Function
 
     Private Sub StartGame(ByVal iGame As Integer, ByVal strArguments As String)
