@@ -342,51 +342,7 @@ Partial Public Class main
                 ' the number last written, so derived entries and nested archives continue the
                 ' sequence.
                 While ZipEnt IsNot Nothing
-                    intCounter += 1
-                    ' Names in the list below are recorded by file name only, so pack/script.dat
-                    ' becomes script.dat in the game folder root.
-                    strEntry = ZipEnt.ToString
-                    'Here we check a bunch of files and check if they are any other TR game ones
-                    If strEntry.ToLower.EndsWith("effects.bin") Or strEntry.ToLower.EndsWith("script.dat") Or strEntry.ToLower.EndsWith("bass.dll") Or strEntry.ToLower.EndsWith("script2.dat") Or strEntry.ToLower.EndsWith("string2.dat") Or strEntry.ToLower.EndsWith("strings2.dat") Or strEntry.ToLower.EndsWith(".zip") Or strEntry.ToLower.EndsWith(TR4exe) _
-                        Or strEntry.ToLower.EndsWith("objects.h") Or strEntry.ToLower.EndsWith(DefaultImage) Or strEntry.ToLower.EndsWith("tombpc.1") Or strEntry.ToLower.EndsWith("tombpc.2") Or strEntry.ToLower.EndsWith("data.bin") Or strEntry.ToLower.EndsWith("german.dat") Or strEntry.ToLower.EndsWith("tomb_nextgeneration.dll") _
-                        Or strEntry.ToLower.EndsWith("madplay.exe") Or strEntry.ToLower.EndsWith("start_me.exe") Or strEntry.ToLower.EndsWith("english.dat") Then
-                        'extract immidiately....
-                        strEntry = Path.GetFileName(ZipEnt.ToString)
-                    End If
-
-                    ' Each rule tests the value left by the rules before it, so the last matching
-                    ' rule decides the folder.
-                    If strEntry.ToLower.EndsWith(".wav") And strEntry.ToLower.Contains("samples/") Then strEntry = "sound\samples\" & Path.GetFileName(ZipEnt.ToString)
-                    If strEntry.ToLower.EndsWith(".wav") Or strEntry.ToLower.EndsWith(".ogg") Or strEntry.ToLower.EndsWith(".mp3") Then strEntry = "audio\" & Path.GetFileName(ZipEnt.ToString)
-                    If strEntry.ToLower.EndsWith(".bik") Then strEntry = "FMV\" & Path.GetFileName(ZipEnt.ToString)
-                    If strEntry.ToLower.EndsWith(".phd") Or strEntry.ToLower.EndsWith(".tr2") Or strEntry.ToLower.EndsWith(".tr4") Or strEntry.ToLower.EndsWith("uklogo.pak") Or strEntry.ToLower.EndsWith("main.sfx") Or strEntry.ToLower.EndsWith("tombpc.dat") Or strEntry.ToLower.EndsWith(".trc") Then strEntry = "data\" & Path.GetFileName(ZipEnt.ToString)
-                    If strEntry.ToLower.EndsWith(".cd") Or strEntry.ToLower.EndsWith(".lar") Or strEntry.ToLower.EndsWith(".raw") Or strEntry.ToLower.EndsWith(".sam") Or strEntry.ToLower.EndsWith(".sfx") Or strEntry.ToLower.EndsWith("font.pc") Or strEntry.ToLower.EndsWith(".swd") Or strEntry.ToLower.EndsWith(".tom") Or strEntry.ToLower.EndsWith(".wad") Or strEntry.ToLower.EndsWith(".was") Then strEntry = "graphics\wads\" & Path.GetFileName(ZipEnt.ToString)
-
-                    'And now for the xml-file
-                    myXmlTextWriter.WriteElementString("File" & intCounter, strEntry)
-                    'If an mp3/ogg-file is added then add also a wave-file...
-                    If strEntry.ToLower.EndsWith(".mp3") Or strEntry.ToLower.EndsWith(".ogg") Then
-                        If strEntry.ToLower.EndsWith(".ogg") Then bFoundOGG = True
-                        If strEntry.ToLower.EndsWith(".mp3") Then bFoundMP3 = True
-                        ' The .wav listed next to an .mp3 or .ogg gets its own number. For
-                        ' example, music/track1.mp3 gives File1 audio\track1.mp3 and File2
-                        ' audio\track1.wav.
-                        strEntry = "audio\" & Path.GetFileNameWithoutExtension(ZipEnt.ToString) & ".wav"
-                        intCounter += 1
-                        myXmlTextWriter.WriteElementString("File" & intCounter, strEntry)
-                    End If
-                    If strEntry.ToLower.EndsWith("bass.dll") Then bFoundBass = True
-                    If strEntry.ToLower.EndsWith("script.dat") Then bFoundScript = True
-
-                    'If a TOMB file was found then add also a tr4-datafile....
-                    If strEntry.ToLower.EndsWith(".tom") Then
-                        ' A .tom also produces data\<name>.tr4, so level.tom adds data\level.tr4
-                        ' right after graphics\wads\level.tom.
-                        strEntry = "data\" & Path.GetFileNameWithoutExtension(ZipEnt.ToString) & ".tr4"
-                        intCounter += 1
-                        myXmlTextWriter.WriteElementString("File" & intCounter, strEntry)
-                        bFoundTOM = True
-                    End If
+                    strEntry = ListStateEntry(ZipEnt, myXmlTextWriter, intCounter)
 
                     If strEntry.ToLower.EndsWith(".zip") Then
                         Try
@@ -487,6 +443,61 @@ Partial Public Class main
     End Function
 
     ''' <summary>
+    ''' Lists one entry of a package archive in the state file under the game-folder path it will
+    ''' occupy, with the .wav or .tr4 made from it, and notes what it brings. Returns the listed path;
+    ''' intCounter holds the number last written.
+    ''' </summary>
+    Private Function ListStateEntry(ByVal ZipEnt As Zip.ZipEntry, ByVal myXmlTextWriter As Xml.XmlTextWriter, ByRef intCounter As Integer) As String
+        Dim strEntry As String
+        intCounter += 1
+        ' Names in the list below are recorded by file name only, so pack/script.dat
+        ' becomes script.dat in the game folder root.
+        strEntry = ZipEnt.ToString
+        'Here we check a bunch of files and check if they are any other TR game ones
+        If strEntry.ToLower.EndsWith("effects.bin") Or strEntry.ToLower.EndsWith("script.dat") Or strEntry.ToLower.EndsWith("bass.dll") Or strEntry.ToLower.EndsWith("script2.dat") Or strEntry.ToLower.EndsWith("string2.dat") Or strEntry.ToLower.EndsWith("strings2.dat") Or strEntry.ToLower.EndsWith(".zip") Or strEntry.ToLower.EndsWith(TR4exe) _
+            Or strEntry.ToLower.EndsWith("objects.h") Or strEntry.ToLower.EndsWith(DefaultImage) Or strEntry.ToLower.EndsWith("tombpc.1") Or strEntry.ToLower.EndsWith("tombpc.2") Or strEntry.ToLower.EndsWith("data.bin") Or strEntry.ToLower.EndsWith("german.dat") Or strEntry.ToLower.EndsWith("tomb_nextgeneration.dll") _
+            Or strEntry.ToLower.EndsWith("madplay.exe") Or strEntry.ToLower.EndsWith("start_me.exe") Or strEntry.ToLower.EndsWith("english.dat") Then
+            'extract immidiately....
+            strEntry = Path.GetFileName(ZipEnt.ToString)
+        End If
+
+        ' Each rule tests the value left by the rules before it, so the last matching
+        ' rule decides the folder.
+        If strEntry.ToLower.EndsWith(".wav") And strEntry.ToLower.Contains("samples/") Then strEntry = "sound\samples\" & Path.GetFileName(ZipEnt.ToString)
+        If strEntry.ToLower.EndsWith(".wav") Or strEntry.ToLower.EndsWith(".ogg") Or strEntry.ToLower.EndsWith(".mp3") Then strEntry = "audio\" & Path.GetFileName(ZipEnt.ToString)
+        If strEntry.ToLower.EndsWith(".bik") Then strEntry = "FMV\" & Path.GetFileName(ZipEnt.ToString)
+        If strEntry.ToLower.EndsWith(".phd") Or strEntry.ToLower.EndsWith(".tr2") Or strEntry.ToLower.EndsWith(".tr4") Or strEntry.ToLower.EndsWith("uklogo.pak") Or strEntry.ToLower.EndsWith("main.sfx") Or strEntry.ToLower.EndsWith("tombpc.dat") Or strEntry.ToLower.EndsWith(".trc") Then strEntry = "data\" & Path.GetFileName(ZipEnt.ToString)
+        If strEntry.ToLower.EndsWith(".cd") Or strEntry.ToLower.EndsWith(".lar") Or strEntry.ToLower.EndsWith(".raw") Or strEntry.ToLower.EndsWith(".sam") Or strEntry.ToLower.EndsWith(".sfx") Or strEntry.ToLower.EndsWith("font.pc") Or strEntry.ToLower.EndsWith(".swd") Or strEntry.ToLower.EndsWith(".tom") Or strEntry.ToLower.EndsWith(".wad") Or strEntry.ToLower.EndsWith(".was") Then strEntry = "graphics\wads\" & Path.GetFileName(ZipEnt.ToString)
+
+        'And now for the xml-file
+        myXmlTextWriter.WriteElementString("File" & intCounter, strEntry)
+        'If an mp3/ogg-file is added then add also a wave-file...
+        If strEntry.ToLower.EndsWith(".mp3") Or strEntry.ToLower.EndsWith(".ogg") Then
+            If strEntry.ToLower.EndsWith(".ogg") Then bFoundOGG = True
+            If strEntry.ToLower.EndsWith(".mp3") Then bFoundMP3 = True
+            ' The .wav listed next to an .mp3 or .ogg gets its own number. For
+            ' example, music/track1.mp3 gives File1 audio\track1.mp3 and File2
+            ' audio\track1.wav.
+            strEntry = "audio\" & Path.GetFileNameWithoutExtension(ZipEnt.ToString) & ".wav"
+            intCounter += 1
+            myXmlTextWriter.WriteElementString("File" & intCounter, strEntry)
+        End If
+        If strEntry.ToLower.EndsWith("bass.dll") Then bFoundBass = True
+        If strEntry.ToLower.EndsWith("script.dat") Then bFoundScript = True
+
+        'If a TOMB file was found then add also a tr4-datafile....
+        If strEntry.ToLower.EndsWith(".tom") Then
+            ' A .tom also produces data\<name>.tr4, so level.tom adds data\level.tr4
+            ' right after graphics\wads\level.tom.
+            strEntry = "data\" & Path.GetFileNameWithoutExtension(ZipEnt.ToString) & ".tr4"
+            intCounter += 1
+            myXmlTextWriter.WriteElementString("File" & intCounter, strEntry)
+            bFoundTOM = True
+        End If
+        Return strEntry
+    End Function
+
+    ''' <summary>
     ''' Lists the entries of an archive nested in the package into the state file, by the rules of
     ''' the outer loop, numbered on from counter. Returns the number last written.
     ''' </summary>
@@ -494,33 +505,7 @@ Partial Public Class main
         Dim NestedZip As New Zip.ZipInputStream(File.OpenRead(zipFile))
         Dim ZipEnt As Zip.ZipEntry = NestedZip.GetNextEntry
         While ZipEnt IsNot Nothing
-            counter += 1
-            Dim strEntry As String = ZipEnt.ToString
-            Dim strName As String = Path.GetFileName(ZipEnt.ToString)
-            If strEntry.ToLower.EndsWith("effects.bin") Or strEntry.ToLower.EndsWith("script.dat") Or strEntry.ToLower.EndsWith("bass.dll") Or strEntry.ToLower.EndsWith("script2.dat") Or strEntry.ToLower.EndsWith("string2.dat") Or strEntry.ToLower.EndsWith("strings2.dat") Or strEntry.ToLower.EndsWith(".zip") Or strEntry.ToLower.EndsWith(TR4exe) _
-                Or strEntry.ToLower.EndsWith("objects.h") Or strEntry.ToLower.EndsWith(DefaultImage) Or strEntry.ToLower.EndsWith("tombpc.1") Or strEntry.ToLower.EndsWith("tombpc.2") Or strEntry.ToLower.EndsWith("data.bin") Or strEntry.ToLower.EndsWith("german.dat") Or strEntry.ToLower.EndsWith("tomb_nextgeneration.dll") _
-                Or strEntry.ToLower.EndsWith("madplay.exe") Or strEntry.ToLower.EndsWith("start_me.exe") Or strEntry.ToLower.EndsWith("english.dat") Then
-                strEntry = strName
-            End If
-            If strEntry.ToLower.EndsWith(".wav") And strEntry.ToLower.Contains("samples/") Then strEntry = "sound\samples\" & strName
-            If strEntry.ToLower.EndsWith(".wav") Or strEntry.ToLower.EndsWith(".ogg") Or strEntry.ToLower.EndsWith(".mp3") Then strEntry = "audio\" & strName
-            If strEntry.ToLower.EndsWith(".bik") Then strEntry = "FMV\" & strName
-            If strEntry.ToLower.EndsWith(".phd") Or strEntry.ToLower.EndsWith(".tr2") Or strEntry.ToLower.EndsWith(".tr4") Or strEntry.ToLower.EndsWith("uklogo.pak") Or strEntry.ToLower.EndsWith("main.sfx") Or strEntry.ToLower.EndsWith("tombpc.dat") Or strEntry.ToLower.EndsWith(".trc") Then strEntry = "data\" & strName
-            If strEntry.ToLower.EndsWith(".cd") Or strEntry.ToLower.EndsWith(".lar") Or strEntry.ToLower.EndsWith(".raw") Or strEntry.ToLower.EndsWith(".sam") Or strEntry.ToLower.EndsWith(".sfx") Or strEntry.ToLower.EndsWith("font.pc") Or strEntry.ToLower.EndsWith(".swd") Or strEntry.ToLower.EndsWith(".tom") Or strEntry.ToLower.EndsWith(".wad") Or strEntry.ToLower.EndsWith(".was") Then strEntry = "graphics\wads\" & strName
-            writer.WriteElementString("File" & counter, strEntry)
-            If strEntry.ToLower.EndsWith(".mp3") Or strEntry.ToLower.EndsWith(".ogg") Then
-                If strEntry.ToLower.EndsWith(".ogg") Then bFoundOGG = True
-                If strEntry.ToLower.EndsWith(".mp3") Then bFoundMP3 = True
-                counter += 1
-                writer.WriteElementString("File" & counter, "audio\" & Path.GetFileNameWithoutExtension(strName) & ".wav")
-            End If
-            If strEntry.ToLower.EndsWith("bass.dll") Then bFoundBass = True
-            If strEntry.ToLower.EndsWith("script.dat") Then bFoundScript = True
-            If strEntry.ToLower.EndsWith(".tom") Then
-                counter += 1
-                writer.WriteElementString("File" & counter, "data\" & Path.GetFileNameWithoutExtension(strName) & ".tr4")
-                bFoundTOM = True
-            End If
+            ListStateEntry(ZipEnt, writer, counter)
             ZipEnt = NestedZip.GetNextEntry
         End While
         NestedZip.Close()
