@@ -417,12 +417,13 @@ Partial Public Class main
     End Function
 
     Private Sub cmdStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdStart.Click
-        If SelectedGame() = 0 Then Exit Sub
+        Dim iGame As Integer = SelectedGame()
+        If iGame = 0 Then Exit Sub
         ' A selection that is not installed yet is installed first.
         If cmdInstall.Enabled Then cmdInstall_Click(sender, e)
         XMLFiles.WriteSingleEntry(ApplicationPath & "\" & DBFile, "Title", lstModListAskSelectedItem(), "LastPlayed", Now.ToString)
         RefreshModStats()
-        StartGame(SelectedGame(), "")
+        StartGame(iGame, "")
     End Sub
 
     Private Sub cmdAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAdd.Click

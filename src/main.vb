@@ -62,8 +62,10 @@ Partial Public Class main
         SelLngFile = ReadSetting("LngFile", "lng-" & Globalization.CultureInfo.CurrentUICulture.TwoLetterISOLanguageName & ".xml")
         If Not IO.File.Exists(ApplicationPath & "\" & SelLngFile) Then SelLngFile = "lng-en.xml"
         Dim lstMorePaths As New List(Of String)
-        Do Until ReadSetting("OtherModPaths_" & lstMorePaths.Count, "") = ""
-            lstMorePaths.Add(ReadSetting("OtherModPaths_" & lstMorePaths.Count, ""))
+        Do
+            Dim strMorePath As String = ReadSetting("OtherModPaths_" & lstMorePaths.Count, "")
+            If strMorePath = "" Then Exit Do
+            lstMorePaths.Add(strMorePath)
         Loop
         strMoreModPaths = lstMorePaths.ToArray
         bTR1Installed = cfgTR1Path <> "" AndAlso IO.File.Exists(GameExe(1))
@@ -152,8 +154,9 @@ Partial Public Class main
         strTR5Setup.Enabled = bTR5Installed
 
         Me.Size = New Size(CInt(ReadSetting("FrmSizeX", CStr(Width))), CInt(ReadSetting("FrmSizeY", CStr(Height))))
+        Dim cols() As ColumnHeader = WidthColumns()
         For i As Integer = 0 To 5
-            WidthColumns(i).Width = CInt(ReadSetting("ColumnWith" & i, CStr(WidthColumns(i).Width)))
+            cols(i).Width = CInt(ReadSetting("ColumnWith" & i, CStr(cols(i).Width)))
         Next
 
         ' Row images: the game of the row, 1 to 5, at index 0 to 4.
