@@ -6,8 +6,11 @@ Public Class StartTests
     Public Sub ListsTheOriginalRowAndThePackageRows()
         Using w As New World
             w.Package("Demo", "Demo/data/level1.tr4", "L1", "Demo/data/level2.tr4", "L2")
+            w.Package("Night", "data/night.trc", "")
+            w.Package("Music", "audio/001.wav", "")
             Dim frm As main = w.OpenMain()
             Assert.Equal({" Original (TR4)", "Demo"}, World.RowTexts(frm))
+            Assert.Equal({"5", "0"}, {w.DBEntry("Night", "Game"), w.DBEntry("Music", "Game")})
             Assert.Equal("TR4: Original", frm.lblTR4InstalledMod.Text)
             Assert.Equal("TR1: not installed", frm.lblTR1InstalledMod.Text)
             Assert.Equal("2", frm.lstModList.Items(1).SubItems(4).Text)
