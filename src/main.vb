@@ -179,8 +179,9 @@ Partial Public Class main
                 Dim ModNode As XmlNode = doc.DocumentElement.ChildNodes.Cast(Of XmlNode).FirstOrDefault(Function(n) n("FileName") IsNot Nothing AndAlso n("FileName").InnerText = IO.Path.GetFileName(strZip))
                 If ModNode Is Nothing Then ModNode = PutModEntry(doc, strZip)
                 ' A row only for a game that is set up, as the Original rows: install and start use its folder.
-                If Not bInstalled.ElementAtOrDefault(CInt(ModNode("Game").InnerText) - 1) Then Continue For
-                lstModList.Items.Add(ModNode.Attributes("Title").Value, CInt(ModNode("Game").InnerText) - 1).SubItems.AddRange(New String() { _
+                Dim iGame As Integer = CInt(ModNode("Game").InnerText)
+                If Not bInstalled.ElementAtOrDefault(iGame - 1) Then Continue For
+                lstModList.Items.Add(ModNode.Attributes("Title").Value, iGame - 1).SubItems.AddRange(New String() { _
                     ModNode("Autor").InnerText, Format(New IO.FileInfo(strZip).Length / 1048576, "0.0") & " MB", IO.File.GetLastWriteTime(strZip).ToShortDateString, _
                     ModNode("LevelCount").InnerText, ModNode("Finished").InnerText, ModNode("ModScore").InnerText})
             Next
