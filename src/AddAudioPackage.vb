@@ -20,14 +20,14 @@ Public Class AddAudioPackage
 
     Private Sub AddAudioPackage_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The first lookup that fails skips all later ones, so those controls keep their designer
-        ' text.
+        ' text. The stored audio archive is read first, so that OK keeps it.
         Try
+            txtAddAudFile.Text = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & main.DBFile, "Title", main.strSelectedMod, "AdditionalAudioFile")
             Me.Text = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & main.SelLngFile, "element", "strAddAudipPackage", "translated")
             OK_Button.Text = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & main.SelLngFile, "element", "cmdOK", "translated")
             Cancel_Button.Text = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & main.SelLngFile, "element", "cmdCancel", "translated")
             lblAudioPackageTxt.Text = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & main.SelLngFile, "element", "strAddAudioPackageText", "translated") & " " & main.strSelectedMod
             cmdBrowseAddAudFile.Text = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & main.SelLngFile, "element", "cmdBrowseModPath", "translated")
-            txtAddAudFile.Text = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & main.DBFile, "Title", main.strSelectedMod, "AdditionalAudioFile")
         Catch ex As Exception
         End Try
     End Sub

@@ -110,6 +110,9 @@ Partial Public Class main
                 Case " " & strOriginal & " (" & TitleTR1 & ")"
                     Dim ariFiles() As String = Directory.GetFiles(cfgTR1Path, "savegame.*")
                     Dim strDBEntry As String = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & DBFile, "Title", mstateTR1, "FileName")
+                    If strDBEntry = "NoEntry" Then
+                        strDBEntry = mstateTR1
+                    End If
                     If ariFiles.GetLength(0) > 0 Then
                         ZipFiles.ZipSaves(cfgTR1Path & "\allsaves\" & strDBEntry & ".zip", cfgTR1Path, "savegame.*")
                         cfgDoPath = cfgTR1Path
@@ -118,6 +121,9 @@ Partial Public Class main
                 Case " " & strOriginal & " (" & TitleTR2 & ")"
                     Dim ariFiles() As String = Directory.GetFiles(cfgTR2Path, "savegame.*")
                     Dim strDBEntry As String = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & DBFile, "Title", mstateTR2, "FileName")
+                    If strDBEntry = "NoEntry" Then
+                        strDBEntry = mstateTR2
+                    End If
                     If ariFiles.GetLength(0) > 0 Then
                         ZipFiles.ZipSaves(cfgTR2Path & "\allsaves\" & strDBEntry & ".zip", cfgTR2Path, "savegame.*")
                         cfgDoPath = cfgTR2Path
@@ -126,6 +132,9 @@ Partial Public Class main
                 Case " " & strOriginal & " (" & TitleTR3 & ")"
                     Dim ariFiles() As String = Directory.GetFiles(cfgTR3Path, "savegame.*")
                     Dim strDBEntry As String = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & DBFile, "Title", mstateTR3, "FileName")
+                    If strDBEntry = "NoEntry" Then
+                        strDBEntry = mstateTR3
+                    End If
                     If ariFiles.GetLength(0) > 0 Then
                         ZipFiles.ZipSaves(cfgTR3Path & "\allsaves\" & strDBEntry & ".zip", cfgTR3Path, "savegame.*")
                         cfgDoPath = cfgTR3Path
@@ -151,6 +160,9 @@ Partial Public Class main
                 Case " " & strOriginal & " (" & TitleTR5 & ")"
                     Dim ariFiles() As String = Directory.GetFiles(cfgTR5Path, "savegame.*")
                     Dim strDBEntry As String = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & DBFile, "Title", mstateTR5, "FileName")
+                    If strDBEntry = "NoEntry" Then
+                        strDBEntry = mstateTR5
+                    End If
                     If ariFiles.GetLength(0) > 0 Then
                         ZipFiles.ZipSaves(cfgTR5Path & "\allsaves\" & strDBEntry & ".zip", cfgTR5Path, "savegame.*")
                         cfgDoPath = cfgTR5Path
@@ -288,10 +300,11 @@ Partial Public Class main
             XmlDoc.Close()
 
             If File.Exists(cfgDoPath & "\" & BckupFile) Then
-                ZipFiles.UnzipSingleFile(cfgDoPath & "\" & BckupFile, cfgDoPath, ".")
-                ' The archive is deleted only after the unzip returns, so a failed extraction
+                ' The archive is deleted only after the unzip succeeds, so a failed extraction
                 ' keeps it. After a successful run a second call finds nothing to restore.
-                File.Delete(cfgDoPath & "\" & BckupFile)
+                If ZipFiles.UnzipSingleFile(cfgDoPath & "\" & BckupFile, cfgDoPath, ".") Then
+                    File.Delete(cfgDoPath & "\" & BckupFile)
+                End If
             End If
         Catch ex As Exception
 
@@ -349,9 +362,9 @@ Partial Public Class main
                             ' The nested archive is looked for in cfgModPath first, then in each
                             ' strMoreModPaths folder in order, stopping at the first that yields
                             ' it.
-                            If Not ZipFiles.UnzipSingleFile(cfgModPath & "\" & strDatafile, TempPath, Path.GetFileName(strEntry)) Then
+                            If Not ZipFiles.UnzipSingleFile(cfgModPath & "\" & strDatafile, TempPath, System.Text.RegularExpressions.Regex.Escape(Path.GetFileName(strEntry))) Then
                                 For Each strMorePath As String In strMoreModPaths
-                                    If ZipFiles.UnzipSingleFile(strMorePath & "\" & strDatafile, TempPath, Path.GetFileName(strEntry)) Then
+                                    If ZipFiles.UnzipSingleFile(strMorePath & "\" & strDatafile, TempPath, System.Text.RegularExpressions.Regex.Escape(Path.GetFileName(strEntry))) Then
                                         Exit For
                                     End If
                                 Next
@@ -394,6 +407,7 @@ Partial Public Class main
 
                                 ZipEnt2 = ModZip2.GetNextEntry
                             End While
+                            ModZip2.Close()
                         Catch
 
                         End Try

@@ -73,16 +73,16 @@ Public Class RenameTitleAuthor
     End Sub
 
     Private Sub RenameTitleAuthor_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' On any read failure the dialog still opens, keeping whatever text was already set.
+        ' On any read failure the dialog still opens, keeping whatever text was already set. Title
+        ' and author are read first, so that OK keeps them.
         Try
+            txtName.Text = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & main.DBFile, "Title", main.strSelectedMod, "Title")
+            txtAuthor.Text = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & main.DBFile, "Title", main.strSelectedMod, "Autor")
+
             Me.Text = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & main.SelLngFile, "element", "strRenameTitleAuthor", "translated")
 
             OK_Button.Text = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & main.SelLngFile, "element", "cmdOK", "translated")
             Cancel_Button.Text = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & main.SelLngFile, "element", "cmdCancel", "translated")
-
-
-            txtName.Text = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & main.DBFile, "Title", main.strSelectedMod, "Title")
-            txtAuthor.Text = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & main.DBFile, "Title", main.strSelectedMod, "Autor")
         Catch ex As Exception
 
         End Try

@@ -95,6 +95,15 @@ Public Class Setup
                 ' ReadSingleEntry returns the text "NoEntry" or "NoFile" instead of a value. Each
                 ' field swaps that for its own default, such as column widths 275/120/60/70/55/60
                 ' and a 1024 x 768 window.
+                ' A folder or language that the file leaves out starts empty, as without a file.
+                If cfgTR1Path = "NoEntry" Or cfgTR1Path = "NoFile" Then cfgTR1Path = ""
+                If cfgTR2Path = "NoEntry" Or cfgTR2Path = "NoFile" Then cfgTR2Path = ""
+                If cfgTR3Path = "NoEntry" Or cfgTR3Path = "NoFile" Then cfgTR3Path = ""
+                If cfgTR4Path = "NoEntry" Or cfgTR4Path = "NoFile" Then cfgTR4Path = ""
+                If cfgTR5Path = "NoEntry" Or cfgTR5Path = "NoFile" Then cfgTR5Path = ""
+                If cfgModPath = "NoEntry" Or cfgModPath = "NoFile" Then cfgModPath = ""
+                If cfgLngFile = "NoEntry" Or cfgLngFile = "NoFile" Then cfgLngFile = ""
+
                 If strSortColumn = "NoEntry" Or strSortColumn = "NoFile" Then
                     strSortColumn = ""
                 End If
@@ -256,52 +265,53 @@ Public Class Setup
         ' Save configuration file
         Try
             ' Create an XML TextWriter
-            Dim xmlOut As New Xml.XmlTextWriter(ApplicationPath & "\" & SetupFile, System.Text.Encoding.UTF8)
-            ' Create an XML file
-            With xmlOut
-                'Formatting -> Indented for subnodes are to be indented
-                .Formatting = Xml.Formatting.Indented
-                'Sets the number of IndentChars to 2 (default is 2 spaces)
-                .Indentation = 2
-                ' Write the XML declaration
-                .WriteStartDocument()
-                ' set the root element
-                .WriteStartElement("Entries")
-                'Saves the initial window state and also current column settings
-                .WriteStartElement("Setup")
-                ' This attribute name and value match the "Application" and ApplicationName
-                ' arguments passed to ReadSingleEntry in Setup_Load.
-                .WriteAttributeString("Application", ApplicationName)
-                .WriteElementString("TR1Path", txtTR1Path.Text)
-                .WriteElementString("TR2Path", txtTR2Path.Text)
-                .WriteElementString("TR3Path", txtTR3Path.Text)
-                .WriteElementString("TR4Path", txtTR4Path.Text)
-                .WriteElementString("TR5Path", txtTR5Path.Text)
-                .WriteElementString("ModPath", txtModPath.Text)
-                .WriteElementString("OtherModPaths", lstMoreModPaths.ToString)
-                .WriteElementString("LngFile", cmbSelLang.SelectedItem.ToString)
-                .WriteElementString("SortColumn", strSortColumn)
-                .WriteElementString("LastPlayed", strLastPlayed)
-                .WriteElementString("ColumnWith0", iColumnWith0)
-                .WriteElementString("ColumnWith1", iColumnWith1)
-                .WriteElementString("ColumnWith2", iColumnWith2)
-                .WriteElementString("ColumnWith3", iColumnWith3)
-                .WriteElementString("ColumnWith4", iColumnWith4)
-                .WriteElementString("ColumnWith5", iColumnWith5)
-                .WriteElementString("SortingColumnOrder", iColumnOrder)
-                .WriteElementString("FrmSizeX", iFrmSizeX)
-                .WriteElementString("FrmSizeY", iFrmSizeY)
-                ' Indices are written from 0 with no gaps, which is the sequence the loading loop
-                ' expects.
-                For iMoreModPathsCounter = 0 To lstMoreModPaths.Items.Count - 1
-                    .WriteElementString("OtherModPaths_" & iMoreModPathsCounter, cfgMoreModPaths(iMoreModPathsCounter))
-                Next
-                .WriteEndElement()
-                ' Close everything
-                .WriteEndElement()
-                .WriteEndDocument()
-                .Close()
-            End With
+            Using xmlOut As New Xml.XmlTextWriter(ApplicationPath & "\" & SetupFile, System.Text.Encoding.UTF8)
+                ' Create an XML file
+                With xmlOut
+                    'Formatting -> Indented for subnodes are to be indented
+                    .Formatting = Xml.Formatting.Indented
+                    'Sets the number of IndentChars to 2 (default is 2 spaces)
+                    .Indentation = 2
+                    ' Write the XML declaration
+                    .WriteStartDocument()
+                    ' set the root element
+                    .WriteStartElement("Entries")
+                    'Saves the initial window state and also current column settings
+                    .WriteStartElement("Setup")
+                    ' This attribute name and value match the "Application" and ApplicationName
+                    ' arguments passed to ReadSingleEntry in Setup_Load.
+                    .WriteAttributeString("Application", ApplicationName)
+                    .WriteElementString("TR1Path", txtTR1Path.Text)
+                    .WriteElementString("TR2Path", txtTR2Path.Text)
+                    .WriteElementString("TR3Path", txtTR3Path.Text)
+                    .WriteElementString("TR4Path", txtTR4Path.Text)
+                    .WriteElementString("TR5Path", txtTR5Path.Text)
+                    .WriteElementString("ModPath", txtModPath.Text)
+                    .WriteElementString("OtherModPaths", lstMoreModPaths.ToString)
+                    .WriteElementString("LngFile", CStr(cmbSelLang.SelectedItem))
+                    .WriteElementString("SortColumn", strSortColumn)
+                    .WriteElementString("LastPlayed", strLastPlayed)
+                    .WriteElementString("ColumnWith0", iColumnWith0)
+                    .WriteElementString("ColumnWith1", iColumnWith1)
+                    .WriteElementString("ColumnWith2", iColumnWith2)
+                    .WriteElementString("ColumnWith3", iColumnWith3)
+                    .WriteElementString("ColumnWith4", iColumnWith4)
+                    .WriteElementString("ColumnWith5", iColumnWith5)
+                    .WriteElementString("SortingColumnOrder", iColumnOrder)
+                    .WriteElementString("FrmSizeX", iFrmSizeX)
+                    .WriteElementString("FrmSizeY", iFrmSizeY)
+                    ' Indices are written from 0 with no gaps, which is the sequence the loading loop
+                    ' expects.
+                    For iMoreModPathsCounter = 0 To lstMoreModPaths.Items.Count - 1
+                        .WriteElementString("OtherModPaths_" & iMoreModPathsCounter, cfgMoreModPaths(iMoreModPathsCounter))
+                    Next
+                    .WriteEndElement()
+                    ' Close everything
+                    .WriteEndElement()
+                    .WriteEndDocument()
+                    .Close()
+                End With
+            End Using
         Catch ex As Exception
             MessageBox.Show(strSavingSettingsFailed, strError, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

@@ -30,9 +30,9 @@ Friend Class XMLFiles
                         ' document order wins.
                         If ParentNode.Attributes(XMLNodeAttribute).Value = XMLNodeAttrValue And childnode.Name = ReqEntry Then
                             xmldoc.Save(File)
-                            ' InnerXml returns markup, so escaped text stays escaped, for example
-                            ' "&amp;" rather than "&".
-                            Return childnode.InnerXml
+                            ' InnerText returns the text itself, for example "&" where the file
+                            ' holds "&amp;".
+                            Return childnode.InnerText
                         End If
                     Catch Ex As Exception
                     End Try
@@ -66,18 +66,18 @@ Friend Class XMLFiles
                         ' Otherwise the search continues with later entries.
                         If ParentNode.Attributes(XMLNodeAttribute).Value = XMLNodeAttrValue And childnode.Name = ReqEntry Then
                             'check first in cfgModPath for file
-                            If IO.File.Exists(main.cfgModPath & "\" & childnode.InnerXml) Then
+                            If IO.File.Exists(main.cfgModPath & "\" & childnode.InnerText) Then
                                 xmldoc.Save(Xml_File)
-                                Return childnode.InnerXml
+                                Return childnode.InnerText
                             End If
                             'check in Mod Paths
                             Dim Pathloop As Integer
                             ' Extra paths are tried in array order. If strMoreModPaths is Nothing,
                             ' GetLength throws and this entry is skipped.
                             For Pathloop = 0 To main.strMoreModPaths.GetLength(0) - 1
-                                If IO.File.Exists(main.strMoreModPaths(Pathloop) & "\" & childnode.InnerXml) Then
+                                If IO.File.Exists(main.strMoreModPaths(Pathloop) & "\" & childnode.InnerText) Then
                                     xmldoc.Save(Xml_File)
-                                    Return childnode.InnerXml
+                                    Return childnode.InnerText
                                 End If
                             Next
                         End If
@@ -108,10 +108,8 @@ Friend Class XMLFiles
                 For Each childnode In ParentNode.ChildNodes
                     Try
                         If ParentNode.Attributes(XMLNodeAttribute).Value = XMLNodeAttrValue And childnode.Name = ReqEntry Then
-                            ' InnerXml parses ToWriteEntry as markup. A bare "<" or "&" throws,
-                            ' the inner Catch swallows it, and the search goes on, usually ending
-                            ' in "NoEntry".
-                            childnode.InnerXml = ToWriteEntry
+                            ' InnerText stores ToWriteEntry as text, escaping "<" and "&".
+                            childnode.InnerText = ToWriteEntry
                             xmldoc.Save(File)
                             Return "Written"
                         End If
@@ -140,8 +138,8 @@ Friend Class XMLFiles
 				For Each childnode In ParentNode.Attributes
 					Try
 						If ParentNode.Attributes(XMLNodeAttribute).Value = XMLNodeAttrValue And childnode.Name = ReqEntry Then
-							' Setting InnerXml on an attribute replaces its value.
-							childnode.InnerXml = ToWriteEntry
+							' Setting InnerText on an attribute replaces its value.
+							childnode.InnerText = ToWriteEntry
 							xmldoc.Save(File)
 							Return "Written"
 						End If
@@ -169,12 +167,13 @@ Friend Class XMLFiles
             Return "NoFile"
         End Try
         Try
-            For Each ParentNode In xmldoc.DocumentElement
+            ' The walk goes over a copy of the root's children, so a removal does not end it.
+            For Each ParentNode In xmldoc.DocumentElement.Cast(Of XmlNode).ToArray
                 xmlroot = xmldoc.DocumentElement
                 ' An element is removed only if it has at least one child node, because the test
                 ' sits inside this loop. An empty element is never removed.
                 For Each childnode In ParentNode.ChildNodes
-                    If ParentNode.Attributes(XMLNodeAttribute).Value = XMLNodeAttrValue Then
+                    If ParentNode.Attributes(XMLNodeAttribute)?.Value = XMLNodeAttrValue Then
                         xmlroot.RemoveChild(ParentNode)
                         ' This leaves only the inner loop; the walk over the root's children
                         ' continues.
@@ -211,7 +210,7 @@ Friend Class XMLFiles
 			For Each ParentNode In xmldoc.DocumentElement
 				xmlroot = xmldoc.DocumentElement
 				For Each childnode In ParentNode.ChildNodes
-					If ParentNode.Attributes(XMLNodeAttribute).Value = XMLNodeAttrValue Then
+					If ParentNode.Attributes(XMLNodeAttribute)?.Value = XMLNodeAttrValue Then
                         xmlroot.RemoveChild(ParentNode)
                         Exit For
                     End If
@@ -237,7 +236,7 @@ Friend Class XMLFiles
             For Each ParentNode In XMLDocument.DocumentElement
                 xmlroot = XMLDocument.DocumentElement
                 For Each childnode In ParentNode.ChildNodes
-					If ParentNode.Attributes(XMLNodeAttribute).Value = XMLNodeAttrValue Then
+					If ParentNode.Attributes(XMLNodeAttribute)?.Value = XMLNodeAttrValue Then
                         xmlroot.RemoveChild(ParentNode)
                         Exit For
                     End If
@@ -307,12 +306,12 @@ Friend Class XMLFiles
                     ' gives <mod moddir="d:\mod\" modname="mod_masterplan"><x>v</x></mod>.
                     If inz < 2 Then 'first two are for attributes
                         Dim att As XmlAttribute = XMLDocument.CreateAttribute(strEntryName)
-                        If Not strValueNames(inz) = "" Or Not strValueNames(inz) = "NoEntry" Then att.Value = strValueNames(inz)
+                        If Not strValueNames(inz) = "" And Not strValueNames(inz) = "NoEntry" Then att.Value = strValueNames(inz)
                         ModDBElement.Attributes.Append(att)
                     Else
                         NXMLe = XMLDocument.CreateElement(strEntryName)
                         ' InnerText escapes the value, so "&" is stored as "&amp;".
-                        If Not strValueNames(inz) = "" Or Not strValueNames(inz) = "NoEntry" Then NXMLe.InnerText = strValueNames(inz)
+                        If Not strValueNames(inz) = "" And Not strValueNames(inz) = "NoEntry" Then NXMLe.InnerText = strValueNames(inz)
                         ModDBElement.AppendChild(NXMLe)
                     End If
                     inz += 1

@@ -80,7 +80,7 @@ Public Class ZipFiles
     End Function
     ''' <summary>
     ''' Moves every file listed in the state file into an uncompressed backup zip. Each file is
-    ''' deleted only after it has been copied in.
+    ''' deleted only after it has been copied in. Both files are closed also when a file fails.
     ''' </summary>
     Public Shared Function BackUpOriginalFiles(ByVal TRPath As String) As Boolean
         Dim buffer(4096) As Byte
@@ -96,25 +96,29 @@ Public Class ZipFiles
         xrStateFile.Read()
         xrStateFile.Read()
         xrStateFile.Read()
-        Do While True
-            Dim strLine As String = ""
-            xrStateFile.Read()
-            strLine = xrStateFile.ReadString
-            ' An empty element text ends the list.
-            If strLine = "" Then Exit Do
-            If File.Exists(TRPath & "\" & strLine) Then
-                Dim z As New ZipEntry(strLine)
-                ofZip.PutNextEntry(z)
-                Progress.lblProgressFile.Text = TRPath & "\" & strLine
-                Progress.lblProgressFile.Refresh()
-                Using fs As FileStream = File.OpenRead(TRPath & "\" & strLine)
-                    ICSharpCode.SharpZipLib.Core.StreamUtils.Copy(fs, ofZip, buffer)
-                End Using
-                File.Delete(TRPath & "\" & strLine)
-            End If
-        Loop
-        ofZip.Close()
-        xrStateFile.Close()
+        Try
+            Do While True
+                Dim strLine As String = ""
+                xrStateFile.Read()
+                strLine = xrStateFile.ReadString
+                ' An empty element text ends the list.
+                If strLine = "" Then Exit Do
+                If File.Exists(TRPath & "\" & strLine) Then
+                    Dim z As New ZipEntry(strLine)
+                    ofZip.PutNextEntry(z)
+                    Progress.lblProgressFile.Text = TRPath & "\" & strLine
+                    Progress.lblProgressFile.Refresh()
+                    Using fs As FileStream = File.OpenRead(TRPath & "\" & strLine)
+                        ICSharpCode.SharpZipLib.Core.StreamUtils.Copy(fs, ofZip, buffer)
+                    End Using
+                    File.Delete(TRPath & "\" & strLine)
+                End If
+            Loop
+        Finally
+            ofZip.Close()
+            xrStateFile.Close()
+        End Try
+        Return True
     End Function
     Public Shared Function UnzipFile(ByVal strZipFileName As String, ByVal strLocation As String) As Boolean
         If Not File.Exists(strZipFileName) Then
@@ -126,6 +130,7 @@ Public Class ZipFiles
         lngUncompressedSize = GetUncompressedSize(strZipFileName, strLocation)
         Dim ze As ZipEntry = zfFile.GetNextEntry
         Dim overwrite As Boolean = True
+        Dim bComplete As Boolean = True
         If lngUncompressedSize >= 1 Then
             Progress.ProgressBar1.Value = 0
             Progress.ProgressBar1.Maximum = lngUncompressedSize
@@ -138,7 +143,7 @@ Public Class ZipFiles
                 ' extraction can recreate the entry's folder path, and only the first match is
                 ' used.
                 If ze.Name.ToLower.EndsWith(".zip") Then
-                    UnzipSingleFile(strZipFileName, main.TempPath, Path.GetFileName(ze.Name))
+                    UnzipSingleFile(strZipFileName, main.TempPath, System.Text.RegularExpressions.Regex.Escape(Path.GetFileName(ze.Name)))
                     Dim AZipFile() As String = Directory.GetFiles(main.TempPath, Path.GetFileName(ze.Name), SearchOption.AllDirectories)
                     If AZipFile.GetLength(0) <> 0 Then
                         If File.Exists(AZipFile(0)) Then
@@ -146,7 +151,7 @@ Public Class ZipFiles
                             ' outer value and maximum are saved here and restored afterwards.
                             Dim ImProgressValue As Long = Progress.ProgressBar1.Value
                             Dim ImProgressMax As Long = Progress.ProgressBar1.Maximum
-                            UnzipFile(AZipFile(0), strLocation)
+                            If Not UnzipFile(AZipFile(0), strLocation) Then bComplete = False
                             Progress.ProgressBar1.Maximum = ImProgressMax
                             Progress.ProgressBar1.Value = ImProgressValue
                         End If
@@ -200,39 +205,42 @@ Public Class ZipFiles
                 End If
                 If overwrite And Not (ze.IsDirectory) And fileLoc <> "" Then
                     Try
-                        Dim fsNew As FileStream
                         ' The existing file is removed first because FileMode.CreateNew fails if
-                        ' the file exists. A failure on one entry is swallowed, and extraction
-                        ' moves on to the next entry.
+                        ' the file exists. A failure on one entry is noted, and extraction moves on
+                        ' to the next entry.
                         File.Delete(fileLoc)
-                        fsNew = New FileStream(fileLoc, FileMode.CreateNew)
-                        Progress.lblProgressFile.Text = main.ReduceTextLenght(fileLoc)
-                        Progress.Refresh()
-                        Dim size As Long
-                        Do
-                            Dim numBytes As Integer
-                            size = ze.Size
-                            ' ZipInputStream.Read returns only the current entry's data and
-                            ' returns 0 at the entry's end.
-                            numBytes = zfFile.Read(strData, 0, strData.Length)
-                            If numBytes <= 0 Then Exit Do
-                            fsNew.Write(strData, 0, numBytes)
-                            ' The bar moves only when GetUncompressedSize found at least one byte.
-                            If lngUncompressedSize >= 1 Then
-                                Progress.ProgressBar1.Value += numBytes
-                                Progress.ProgressBar1.Update()
-                            End If
-                        Loop
-                        fsNew.Close()
+                        Using fsNew As New FileStream(fileLoc, FileMode.CreateNew)
+                            Progress.lblProgressFile.Text = main.ReduceTextLenght(fileLoc)
+                            Progress.Refresh()
+                            Dim size As Long
+                            Do
+                                Dim numBytes As Integer
+                                size = ze.Size
+                                ' ZipInputStream.Read returns only the current entry's data and
+                                ' returns 0 at the entry's end.
+                                numBytes = zfFile.Read(strData, 0, strData.Length)
+                                If numBytes <= 0 Then Exit Do
+                                fsNew.Write(strData, 0, numBytes)
+                                ' The bar moves only when GetUncompressedSize found at least one
+                                ' byte, and stops at its end where headers left sizes out.
+                                If lngUncompressedSize >= 1 Then
+                                    Progress.ProgressBar1.Value = Math.Min(Progress.ProgressBar1.Maximum, Progress.ProgressBar1.Value + numBytes)
+                                    Progress.ProgressBar1.Update()
+                                End If
+                            Loop
+                        End Using
                     Catch ex As Exception
+                        bComplete = False
                     End Try
                 End If
                 ze = zfFile.GetNextEntry
             Loop
         Catch
             Return False
+        Finally
+            zfFile.Close()
         End Try
-        Return True
+        Return bComplete
     End Function
 
     ''' <summary>
@@ -247,6 +255,7 @@ Public Class ZipFiles
             lngSize += ze.Size
             ze = zfFile.GetNextEntry
         End While
+        zfFile.Close()
         Return lngSize
     End Function
 

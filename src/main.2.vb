@@ -51,6 +51,7 @@ Partial Public Class main
             Try
                 ' The placeholder preview is set before the old temp folders are removed and the
                 ' new package is unpacked.
+                If picModScren.Image IsNot Nothing Then picModScren.Image.Dispose()
                 picModScren.Image = System.Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(ApplicationPath & "\load.bmp")))
 
                 'Aufräumen. Löschen von Dateien aus einer evtl. vorherigen Suche
@@ -164,6 +165,7 @@ Partial Public Class main
                 End Try
             End If
 
+            If picModScren.Image IsNot Nothing Then picModScren.Image.Dispose()
             Try
                 ' Only .bmp files are unpacked into TempImgPath, so a "load.*" hit there is the
                 ' package's preview bitmap. If the folder is missing, GetFiles throws and the
@@ -223,7 +225,7 @@ Partial Public Class main
 
                 'Readme DE.txt
                 If MYFile.ToLower.Contains(strLang) And (Not MYFile.ToLower.Contains("readmehost")) And (Not MYFile.ToLower.Contains("\audio\")) Then
-                    IO.File.Copy(MYFile, IO.Path.GetDirectoryName(MYFile) & "\" & strReadme & IO.Path.GetExtension(MYFile))
+                    IO.File.Copy(MYFile, IO.Path.GetDirectoryName(MYFile) & "\" & strReadme & IO.Path.GetExtension(MYFile), True)
                 End If
                 'Readme DE.txt
 
@@ -486,7 +488,9 @@ Partial Public Class main
 
     Private Sub StrVolEffToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StrVolEffToolStripMenuItem.Click
         StrVolEffToolStripMenuItem.Checked = Not StrVolEffToolStripMenuItem.Checked
-        Microsoft.Win32.Registry.CurrentUser.CreateSubKey(TR4SysReg).SetValue("Volumetric", If(StrVolEffToolStripMenuItem.Checked, 1, 0))
+        Using key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(TR4SysReg)
+            key.SetValue("Volumetric", If(StrVolEffToolStripMenuItem.Checked, 1, 0))
+        End Using
     End Sub
 
 #End Region

@@ -344,8 +344,9 @@ Partial Public Class main
             Try
                 ' Opened read-only. A missing key or value makes this throw, and the menu check
                 ' stays unchanged.
-                Dim key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(TR4SysReg, False)
-                keyval = key.GetValue("Volumetric").ToString
+                Using key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(TR4SysReg, False)
+                    keyval = key.GetValue("Volumetric").ToString
+                End Using
                 If keyval = "1" Then
                     StrVolEffToolStripMenuItem.Checked = True
                 Else
@@ -457,7 +458,8 @@ Partial Public Class main
         lstModList.Sort()
     End Sub
     Private Sub lstModList_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstModList.SelectedIndexChanged
-        ' The placeholder image is shown before the slower reads below.
+        ' The placeholder image is shown before the slower reads below, in place of the last one.
+        If picModScren.Image IsNot Nothing Then picModScren.Image.Dispose()
         picModScren.Image = System.Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(ApplicationPath & "\load.bmp")))
         Me.Cursor = Cursors.WaitCursor
         ' States are re-read on every selection so the install check sees the current state files.
@@ -603,11 +605,11 @@ Partial Public Class main
                         If objNode.Attributes("Title").Value = lstModListAskSelectedItem() Then
                             Select Case ChildNode.Name
                                 Case "Title"
-                                    lblModName.Text = ChildNode.InnerXml
+                                    lblModName.Text = ChildNode.InnerText
                                 Case "Autor"
-                                    lblAuthorText.Text = ChildNode.InnerXml
+                                    lblAuthorText.Text = ChildNode.InnerText
                                 Case "FileName"
-                                    lblFileNameText.Text = ChildNode.InnerXml
+                                    lblFileNameText.Text = ChildNode.InnerText
                                 Case "LevelCount"
                                     ' The text is converted implicitly: LevelCount must be numeric
                                     ' and the flags "True" or "False". A bad value throws, and
@@ -626,7 +628,7 @@ Partial Public Class main
                                 Case "ModScore"
                                     dudRating.Text = ChildNode.InnerXml
                                 Case "LastPlayed"
-                                    lblLastPlayText.Text = ChildNode.InnerXml
+                                    lblLastPlayText.Text = ChildNode.InnerText
                             End Select
                         End If
                     Catch ex As Exception

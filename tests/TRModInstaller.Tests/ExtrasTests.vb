@@ -56,12 +56,13 @@ Public Class ExtrasTests
             Dim frm As main = w.OpenMain()
             Dim bBefore As Boolean = frm.StrVolEffToolStripMenuItem.Checked
             frm.StrVolEffToolStripMenuItem.PerformClick()
-            Dim key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Core Design\Tomb Raider Level Editor\System")
-            Assert.Equal(If(bBefore, "0", "1"), key.GetValue("Volumetric").ToString)
+            ' Mono empties a key that is held open while another on the same path closes, so each read opens its own.
+            Dim volumetric As Func(Of String) = Function() Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Core Design\Tomb Raider Level Editor\System").GetValue("Volumetric").ToString
+            Assert.Equal(If(bBefore, "0", "1"), volumetric())
             frm = w.OpenMain()
             Assert.Equal(Not bBefore, frm.StrVolEffToolStripMenuItem.Checked)
             frm.StrVolEffToolStripMenuItem.PerformClick()
-            Assert.Equal(If(bBefore, "1", "0"), key.GetValue("Volumetric").ToString)
+            Assert.Equal(If(bBefore, "1", "0"), volumetric())
         End Using
     End Sub
 End Class

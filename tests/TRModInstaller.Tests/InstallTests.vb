@@ -47,6 +47,53 @@ Public Class InstallTests
     End Sub
 
     <Fact>
+    Public Sub ABackupThatCannotBeExtractedIsKept()
+        Using w As New World
+            File.WriteAllText(Path.Combine(w.Game, "data", "title.tr4"), "ORIGINAL")
+            w.Package("Demo", "Demo/data/title.tr4", "NEW")
+            Dim frm As main = w.OpenMain()
+            Install(frm, "Demo")
+            Dim strBackup As String = Path.Combine(w.Game, "modbackup.zip")
+            File.WriteAllBytes(strBackup, File.ReadAllBytes(strBackup).Take(40).ToArray)
+            Install(frm, " Original (TR4)")
+            Assert.Equal(40, New FileInfo(strBackup).Length)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A stream that cannot seek, so that an archive written to it leaves sizes out of the headers
+    ''' of entries whose size is not given beforehand.
+    ''' </summary>
+    Private Class OneWayStream
+        Inherits MemoryStream
+        Public Overrides ReadOnly Property CanSeek As Boolean
+            Get
+                Return False
+            End Get
+        End Property
+    End Class
+
+    <Fact>
+    Public Sub AnArchiveWhoseHeadersLeaveSizesOutIsInstalledWhole()
+        Using w As New World
+            Dim known() As Byte = Text.Encoding.UTF8.GetBytes("L1L1")
+            Dim crc As New ICSharpCode.SharpZipLib.Checksum.Crc32
+            crc.Update(known)
+            Dim stream As New OneWayStream
+            Using zos As New ZipOutputStream(stream)
+                zos.PutNextEntry(New ZipEntry("x/data/level1.tr4") With {.CompressionMethod = CompressionMethod.Stored, .Size = known.Length, .CompressedSize = known.Length, .Crc = crc.Value})
+                zos.Write(known, 0, known.Length)
+                zos.PutNextEntry(New ZipEntry("x/data/level2.tr4"))
+                zos.Write(New Byte(9999) {}, 0, 10000)
+            End Using
+            File.WriteAllBytes(Path.Combine(w.Levels, "Streamed.zip"), stream.ToArray)
+            Install(w.OpenMain(), "Streamed")
+            Assert.Equal("L1L1", File.ReadAllText(Path.Combine(w.Game, "data", "level1.tr4")))
+            Assert.Equal(10000, New FileInfo(Path.Combine(w.Game, "data", "level2.tr4")).Length)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub LanguageStepBringsTheChosenLanguagesFilesWhereTheGameReadsThem()
         Using w As New World("lng-de.xml")
             w.Package("Lang", "x/data/level.tr4", "L", "x/script.dat", "S", "x/german.dat", "DE", "x/english.dat", "EN", "x/audio/german_voice.wav", "W")

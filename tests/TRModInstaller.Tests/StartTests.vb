@@ -107,4 +107,20 @@ Public Class StartTests
             Assert.Equal({" Original (TR4)", "Demo"}, World.RowTexts(frm))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub SetupOkSavesTheSettingsWhereTheLanguageIsLeftOutOrHasNoFile()
+        Using w As New World
+            Dim strSettings As String = Path.Combine(w.App, "settings.xml")
+            Dim frm As main = w.OpenMain()
+            File.WriteAllText(strSettings, File.ReadAllText(strSettings).Replace("<LngFile>lng-en.xml</LngFile>", ""))
+            frm.cmdSettings.PerformClick()
+            TRModInstaller.My.MyProject.Forms.Setup.cmdOK.PerformClick()
+            Assert.StartsWith("lng-", w.Setting("LngFile"))
+            File.WriteAllText(strSettings, File.ReadAllText(strSettings).Replace(">" & w.Setting("LngFile") & "<", ">lng-xx.xml<"))
+            frm.cmdSettings.PerformClick()
+            TRModInstaller.My.MyProject.Forms.Setup.cmdOK.PerformClick()
+            Assert.Equal(w.Game, w.Setting("TR4Path"))
+        End Using
+    End Sub
 End Class
