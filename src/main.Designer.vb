@@ -12,9 +12,9 @@ Partial Class main
 
     Private components As System.ComponentModel.IContainer
 
-    'ACHTUNG: Die folgende Prozedur ist f체r den Windows Form-Designer erforderlich.
-    'Das Bearbeiten ist mit dem Windows Form-Designer m철glich.  
-    'Das Bearbeiten mit dem Code-Editor ist nicht m철glich.
+    'ACHTUNG: Die folgende Prozedur ist für den Windows Form-Designer erforderlich.
+    'Das Bearbeiten ist mit dem Windows Form-Designer möglich.  
+    'Das Bearbeiten mit dem Code-Editor ist nicht möglich.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
