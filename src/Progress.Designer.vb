@@ -58,7 +58,7 @@ Partial Class Progress
         Me.ProgressBar1.Size = New System.Drawing.Size(448, 23)
         Me.ProgressBar1.TabIndex = 3
         '
-        'Start
+        'Progress
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
@@ -71,7 +71,7 @@ Partial Class Progress
         Me.Controls.Add(Me.ProgressBar1)
         Me.Controls.Add(Me.PictureBox1)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
-        Me.Name = "Start"
+        Me.Name = "Progress"
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Start"
