@@ -312,28 +312,28 @@ Partial Public Class main
             If Not sLastPlayed = "NoEntry" Then
                 ' lvlindex.xml maps a title to its list index. A non-numeric or out-of-range index
                 ' throws, and the empty Catch leaves nothing selected.
-                Dim iTR4LIindex As Integer = CInt(XMLFiles.ReadSingleEntry(TempPath & "\lvlindex.xml", "Title", sLastPlayed, "Index"))
-                lstModList.Items(iTR4LIindex).Selected() = True
+                Dim iLastPlayedIndex As Integer = CInt(XMLFiles.ReadSingleEntry(TempPath & "\lvlindex.xml", "Title", sLastPlayed, "Index"))
+                lstModList.Items(iLastPlayedIndex).Selected() = True
                 lstModList.Select()
             End If
         Catch
         End Try
         Try
             'Set last: "Sort by column"
-            Dim sSortingColumn As Integer = CInt(XMLFiles.ReadSingleEntry(ApplicationPath & "\settings.xml", "Application", ApplicationName, "SortColumn"))
-            Dim ascColumnOrder As String = XMLFiles.ReadSingleEntry(ApplicationPath & "\settings.xml", "Application", ApplicationName, "SortingColumnOrder")
+            Dim iSortingColumn As Integer = CInt(XMLFiles.ReadSingleEntry(ApplicationPath & "\settings.xml", "Application", ApplicationName, "SortColumn"))
+            Dim strColumnOrder As String = XMLFiles.ReadSingleEntry(ApplicationPath & "\settings.xml", "Application", ApplicationName, "SortingColumnOrder")
             ' Set before FirstColumnOrder so its explicit SortOrder branch decides the order.
             ' FirstColumnOrder strips no existing "> " or "< ", so it expects header text without
             ' an indicator.
-            m_SortingColumn = lstModList.Columns(sSortingColumn)
+            m_SortingColumn = lstModList.Columns(iSortingColumn)
             ' Only "1" restores ascending; any other stored text gives descending. A missing
             ' SortColumn entry makes CInt throw, so no sort is applied.
-            If ascColumnOrder = "1" Then
+            If strColumnOrder = "1" Then
                 'Ascending
-                FirstColumnOrder(sSortingColumn, SortOrder.Ascending)
+                FirstColumnOrder(iSortingColumn, SortOrder.Ascending)
             Else
                 'Descending
-                FirstColumnOrder(sSortingColumn, SortOrder.Descending)
+                FirstColumnOrder(iSortingColumn, SortOrder.Descending)
             End If
         Catch ex As Exception
         End Try
@@ -667,8 +667,8 @@ Partial Public Class main
     ''' Returns False when installing is blocked. cmdStart is always enabled here.
     ''' </summary>
     Public Function DontInstallSame() As Boolean
-        Dim bAllowInstallTR4 As Boolean
-        bAllowInstallTR4 = True
+        Dim bAllowInstall As Boolean
+        bAllowInstall = True
         cmdInstall.Enabled = True
         cmdStart.Enabled = True
         ' Blocks reinstalling a level already installed for any of the five games.
@@ -678,7 +678,7 @@ Partial Public Class main
           Or mstateTR4 = lstModListAskSelectedItem() _
         Or mstateTR5 = lstModListAskSelectedItem() Then
             cmdInstall.Enabled = False
-            bAllowInstallTR4 = False
+            bAllowInstall = False
         End If
         ' And binds tighter than Or, so each line is its own pair: the game still runs its
         ' original and the selected entry is that game's original entry. That entry's text is a
@@ -690,9 +690,9 @@ Partial Public Class main
           Or mstateTR3 = strOriginal And lstModListAskSelectedItem() = " " & strOriginal & " (" & TitleTR3 & ")" _
           Or mstateTR5 = strOriginal And lstModListAskSelectedItem() = " " & strOriginal & " (" & TitleTR5 & ")" Then
             cmdInstall.Enabled = False
-            bAllowInstallTR4 = False
+            bAllowInstall = False
         End If
-        Return bAllowInstallTR4
+        Return bAllowInstall
     End Function
 #End Region
 
