@@ -3,8 +3,8 @@ Public Class RenameTitleAuthor
     Dim ApplicationPath As String = IO.Directory.GetCurrentDirectory ' Get Application Path
     
     Private Sub OK_Button_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles OK_Button.Click
-        Dim _Game As Integer = CInt(XMLFiles.ReadSingleEntry(ApplicationPath & "\" & main.DBFile & "", "Title", main.strSelectedMod, "Game"))
-        Dim tmpPath As String = Nothing
+        Dim iGame As Integer = CInt(XMLFiles.ReadSingleEntry(ApplicationPath & "\" & main.DBFile & "", "Title", main.strSelectedMod, "Game"))
+        Dim strGamePath As String = Nothing
 
         XMLFiles.WriteSingleEntry(ApplicationPath & "\" & main.DBFile & "", "Title", main.strSelectedMod, "Autor", txtAuthor.Text)
         XMLFiles.WriteSingleEntry(ApplicationPath & "\" & main.DBFile & "", "Title", main.strSelectedMod, "Title", txtName.Text)
@@ -13,7 +13,7 @@ Public Class RenameTitleAuthor
         ' title.
         XMLFiles.AlterAttribute(ApplicationPath & "\" & main.DBFile & "", "Title", main.strSelectedMod, "Title", txtName.Text)
 
-        Select Case _Game
+        Select Case iGame
             Case 1
                 Try
                     ' The archive is named after the title. Move failures, such as a missing file
@@ -22,19 +22,19 @@ Public Class RenameTitleAuthor
                     IO.File.Move(main.cfgTR1Path & "\allsaves\" & main.strSelectedMod & ".zip", main.cfgTR1Path & "\allsaves\" & txtName.Text & ".zip")
                 Catch ex As Exception
                 End Try
-                tmpPath = main.cfgTR1Path
+                strGamePath = main.cfgTR1Path
             Case 2
                 Try
                     IO.File.Move(main.cfgTR2Path & "\allsaves\" & main.strSelectedMod & ".zip", main.cfgTR2Path & "\allsaves\" & txtName.Text & ".zip")
                 Catch ex As Exception
                 End Try
-                tmpPath = main.cfgTR2Path
+                strGamePath = main.cfgTR2Path
             Case 3
                 Try
                     IO.File.Move(main.cfgTR3Path & "\allsaves\" & main.strSelectedMod & ".zip", main.cfgTR3Path & "\allsaves\" & txtName.Text & ".zip")
                 Catch ex As Exception
                 End Try
-                tmpPath = main.cfgTR3Path
+                strGamePath = main.cfgTR3Path
             Case 4
                 Try
                     IO.File.Move(main.cfgTR4Path & "\allsaves\" & main.strSelectedMod & ".zip", main.cfgTR4Path & "\allsaves\" & txtName.Text & ".zip")
@@ -46,19 +46,19 @@ Public Class RenameTitleAuthor
                     Catch
                     End Try
                 End Try
-                tmpPath = main.cfgTR4Path
+                strGamePath = main.cfgTR4Path
             Case 5
                 Try
                     IO.File.Move(main.cfgTR5Path & "\allsaves\" & main.strSelectedMod & ".zip", main.cfgTR5Path & "\allsaves\" & txtName.Text & ".zip")
                 Catch ex As Exception
                 End Try
-                tmpPath = main.cfgTR5Path
+                strGamePath = main.cfgTR5Path
         End Select
 
-        ' This matches the mod being active for any game. tmpPath stays Nothing when Game is
+        ' This matches the mod being active for any game. strGamePath stays Nothing when Game is
         ' outside 1 to 5.
         If main.mstateTR1 = main.strSelectedMod Or main.mstateTR2 = main.strSelectedMod Or main.mstateTR3 = main.strSelectedMod Or main.mstateTR4 = main.strSelectedMod Or main.mstateTR5 = main.strSelectedMod Then
-            XMLFiles.WriteSingleEntry(tmpPath & "\" & main.StateFile, "Application", main.ApplicationName, "State", txtName.Text)
+            XMLFiles.WriteSingleEntry(strGamePath & "\" & main.StateFile, "Application", main.ApplicationName, "State", txtName.Text)
         End If
 
         main.Restart(sender.ToString, System.EventArgs.Empty)
