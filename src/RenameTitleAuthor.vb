@@ -3,15 +3,15 @@ Public Class RenameTitleAuthor
     Dim ApplicationPath As String = IO.Directory.GetCurrentDirectory ' Get Application Path
     
     Private Sub OK_Button_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles OK_Button.Click
-        Dim iGame As Integer = CInt(XMLFiles.ReadSingleEntry(ApplicationPath & "\" & main.DBFile & "", "Title", main.strSelectedMod, "Game"))
+        Dim iGame As Integer = CInt(XMLFiles.ReadSingleEntry(ApplicationPath & "\" & main.DBFile, "Title", main.strSelectedMod, "Game"))
         Dim strGamePath As String = Nothing
 
-        XMLFiles.WriteSingleEntry(ApplicationPath & "\" & main.DBFile & "", "Title", main.strSelectedMod, "Autor", txtAuthor.Text)
-        XMLFiles.WriteSingleEntry(ApplicationPath & "\" & main.DBFile & "", "Title", main.strSelectedMod, "Title", txtName.Text)
+        XMLFiles.WriteSingleEntry(ApplicationPath & "\" & main.DBFile, "Title", main.strSelectedMod, "Autor", txtAuthor.Text)
+        XMLFiles.WriteSingleEntry(ApplicationPath & "\" & main.DBFile, "Title", main.strSelectedMod, "Title", txtName.Text)
 
         ' The entry is looked up by this attribute, so changing it re-keys the entry to the new
         ' title.
-        XMLFiles.AlterAttribute(ApplicationPath & "\" & main.DBFile & "", "Title", main.strSelectedMod, "Title", txtName.Text)
+        XMLFiles.AlterAttribute(ApplicationPath & "\" & main.DBFile, "Title", main.strSelectedMod, "Title", txtName.Text)
 
         Select Case iGame
             Case 1
