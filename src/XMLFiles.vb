@@ -298,23 +298,23 @@ Friend Class XMLFiles
                 ' partly built element in the document.
                 XMLDocument.DocumentElement.AppendChild(ModDBElement)
                 'create Nodes and InnerXML
-                Dim inz As Integer = 0
+                Dim iIndex As Integer = 0
                 For Each strEntryName In strEntryNames
-                    Dim NXMLe As XmlNode = Nothing
+                    Dim EntryElement As XmlNode = Nothing
                     ' Index 0 and 1 become attributes, and later names become child elements. For
                     ' example, {"moddir","modname","x"} with {"d:\mod\","mod_masterplan","v"}
                     ' gives <mod moddir="d:\mod\" modname="mod_masterplan"><x>v</x></mod>.
-                    If inz < 2 Then 'first two are for attributes
+                    If iIndex < 2 Then 'first two are for attributes
                         Dim att As XmlAttribute = XMLDocument.CreateAttribute(strEntryName)
-                        If Not strValueNames(inz) = "" And Not strValueNames(inz) = "NoEntry" Then att.Value = strValueNames(inz)
+                        If Not strValueNames(iIndex) = "" And Not strValueNames(iIndex) = "NoEntry" Then att.Value = strValueNames(iIndex)
                         ModDBElement.Attributes.Append(att)
                     Else
-                        NXMLe = XMLDocument.CreateElement(strEntryName)
+                        EntryElement = XMLDocument.CreateElement(strEntryName)
                         ' InnerText escapes the value, so "&" is stored as "&amp;".
-                        If Not strValueNames(inz) = "" And Not strValueNames(inz) = "NoEntry" Then NXMLe.InnerText = strValueNames(inz)
-                        ModDBElement.AppendChild(NXMLe)
+                        If Not strValueNames(iIndex) = "" And Not strValueNames(iIndex) = "NoEntry" Then EntryElement.InnerText = strValueNames(iIndex)
+                        ModDBElement.AppendChild(EntryElement)
                     End If
-                    inz += 1
+                    iIndex += 1
                 Next
             Else
                 val = "Invalid Arguments"
