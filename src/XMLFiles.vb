@@ -11,7 +11,7 @@ Friend Class XMLFiles
     'Returns string with either the value in Xml_File with XMLNodeAttribute="XMLNodeAttrValue" -> following Node ReqEntry / or "NoEntry" if no entry found / or "NoFile" if file didn't load
     '####################################################################################################################################################################################################
     Public Shared Function ReadSingleEntry(ByVal File As String, ByVal XMLNodeAttribute As String, ByVal XMLNodeAttrValue As String, ByVal ReqEntry As String) As String
-        Dim xmldoc As New XmlDocument : Dim ParentNode As XmlNode : Dim childnode As XmlNode : Dim xmlroot As XmlElement = xmldoc.DocumentElement
+        Dim xmldoc As New XmlDocument : Dim ParentNode As XmlNode : Dim childnode As XmlNode
         Try
             ' Any load failure, whether missing file, locked file or malformed XML, is reported as
             ' "NoFile".
@@ -282,7 +282,7 @@ Friend Class XMLFiles
     '####################################################################################################################################################################################################
     Public Shared Function PutModDBEntry(ByVal strEntryNames() As String, ByVal strValueNames() As String, ByVal XMLDocument As XmlDocument) As String
         Dim ModDBElement As XmlNode
-        Dim val As Object = "Written"  'assume all probolems for errors
+        Dim val As String = "Written"  'assume all probolems for errors
         'check if strings actually have values
         If strEntryNames Is Nothing Or strValueNames Is Nothing Then
             val = "No Arguments"
