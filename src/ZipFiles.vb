@@ -45,7 +45,7 @@ Public Class ZipFiles
     Public Shared Function ZipSaves(ByVal strZipFileName As String, ByVal strLocation As String, ByVal FileFilter As String) As Boolean
         Dim strFileName() As String
         Dim strDirName() As String
-        Dim bSaves As Object
+        Dim bSaves As Boolean
         ZipSaves = True
         bSaves = False
         Try
@@ -212,10 +212,8 @@ Public Class ZipFiles
                         Using fsNew As New FileStream(fileLoc, FileMode.CreateNew)
                             Progress.lblProgressFile.Text = main.ReduceTextLenght(fileLoc)
                             Progress.Refresh()
-                            Dim size As Long
                             Do
                                 Dim numBytes As Integer
-                                size = ze.Size
                                 ' ZipInputStream.Read returns only the current entry's data and
                                 ' returns 0 at the entry's end.
                                 numBytes = zfFile.Read(strData, 0, strData.Length)
