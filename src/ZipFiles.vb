@@ -125,7 +125,7 @@ Public Class ZipFiles
             Return False
         End If
         Dim zfFile As New ZipInputStream(File.OpenRead(strZipFileName))
-        Dim strData(2048) As Byte
+        Dim buffer(2048) As Byte
         Dim lngUncompressedSize As Long
         lngUncompressedSize = GetUncompressedSize(strZipFileName, strLocation)
         Dim ze As ZipEntry = zfFile.GetNextEntry
@@ -144,16 +144,16 @@ Public Class ZipFiles
                 ' used.
                 If ze.Name.ToLower.EndsWith(".zip") Then
                     UnzipSingleFile(strZipFileName, main.TempPath, System.Text.RegularExpressions.Regex.Escape(Path.GetFileName(ze.Name)))
-                    Dim AZipFile() As String = Directory.GetFiles(main.TempPath, Path.GetFileName(ze.Name), SearchOption.AllDirectories)
-                    If AZipFile.GetLength(0) <> 0 Then
-                        If File.Exists(AZipFile(0)) Then
+                    Dim NestedZipFiles() As String = Directory.GetFiles(main.TempPath, Path.GetFileName(ze.Name), SearchOption.AllDirectories)
+                    If NestedZipFiles.GetLength(0) <> 0 Then
+                        If File.Exists(NestedZipFiles(0)) Then
                             ' The recursive call resets the bar to the inner archive's size. The
                             ' outer value and maximum are saved here and restored afterwards.
-                            Dim ImProgressValue As Long = Progress.ProgressBar1.Value
-                            Dim ImProgressMax As Long = Progress.ProgressBar1.Maximum
-                            If Not UnzipFile(AZipFile(0), strLocation) Then bComplete = False
-                            Progress.ProgressBar1.Maximum = ImProgressMax
-                            Progress.ProgressBar1.Value = ImProgressValue
+                            Dim OuterProgressValue As Long = Progress.ProgressBar1.Value
+                            Dim OuterProgressMax As Long = Progress.ProgressBar1.Maximum
+                            If Not UnzipFile(NestedZipFiles(0), strLocation) Then bComplete = False
+                            Progress.ProgressBar1.Maximum = OuterProgressMax
+                            Progress.ProgressBar1.Value = OuterProgressValue
                         End If
                     End If
                 ElseIf ze.Name.ToLower.EndsWith("effects.bin") Or ze.Name.ToLower.EndsWith(".zip") Or ze.Name.ToLower.EndsWith("script.dat") _
@@ -216,9 +216,9 @@ Public Class ZipFiles
                                 Dim numBytes As Integer
                                 ' ZipInputStream.Read returns only the current entry's data and
                                 ' returns 0 at the entry's end.
-                                numBytes = zfFile.Read(strData, 0, strData.Length)
+                                numBytes = zfFile.Read(buffer, 0, buffer.Length)
                                 If numBytes <= 0 Then Exit Do
-                                fsNew.Write(strData, 0, numBytes)
+                                fsNew.Write(buffer, 0, numBytes)
                                 ' The bar moves only when GetUncompressedSize found at least one
                                 ' byte, and stops at its end where headers left sizes out.
                                 If lngUncompressedSize >= 1 Then
