@@ -84,8 +84,8 @@ Partial Public Class main
                     ' This game can also keep saves in a save subfolder; files there alone are
                     ' enough to make the archive.
                     If Directory.Exists(cfgTR4Path & "\save") Then
-                        Dim ariFiles2() As String = Directory.GetFiles(cfgTR4Path & "\save", "*.*")
-                        If ariFiles.GetLength(0) > 0 Or ariFiles2.GetLength(0) > 0 Then
+                        Dim ariSaveFiles() As String = Directory.GetFiles(cfgTR4Path & "\save", "*.*")
+                        If ariFiles.GetLength(0) > 0 Or ariSaveFiles.GetLength(0) > 0 Then
                             ZipFiles.ZipSaves(cfgTR4Path & "\allsaves\" & strDBEntry & ".zip", cfgTR4Path, "savegame.*")
                         End If
                     Else
@@ -147,8 +147,8 @@ Partial Public Class main
                         strDBEntry = mstateTR4
                     End If
                     If Directory.Exists(cfgTR4Path & "\save") Then
-                        Dim ariFiles2() As String = Directory.GetFiles(cfgTR4Path & "\save", "*.*")
-                        If ariFiles.GetLength(0) > 0 Or ariFiles2.GetLength(0) > 0 Then
+                        Dim ariSaveFiles() As String = Directory.GetFiles(cfgTR4Path & "\save", "*.*")
+                        If ariFiles.GetLength(0) > 0 Or ariSaveFiles.GetLength(0) > 0 Then
                             ZipFiles.ZipSaves(cfgTR4Path & "\allsaves\" & strDBEntry & ".zip", cfgTR4Path, "savegame.*")
                         End If
                     Else
@@ -182,8 +182,8 @@ Partial Public Class main
             Try
                 ' Most games have no save subfolder; the exception that raises is ignored so it
                 ' does not reach the outer Catch.
-                Dim ariFiles2() As String = Directory.GetFiles(cfgDoPath & "\save", "*.*")
-                For Each strFile As String In ariFiles2
+                Dim ariSaveFiles() As String = Directory.GetFiles(cfgDoPath & "\save", "*.*")
+                For Each strFile As String In ariSaveFiles
                     File.Delete(strFile)
                 Next
             Catch ex As Exception
@@ -388,26 +388,26 @@ Partial Public Class main
                     If File.Exists(strExtraDatafile) And Not bAudioEntry Then
                         bAudioEntry = True
                         Try
-                            Dim ModZip2 As New Zip.ZipInputStream(File.OpenRead(strExtraDatafile))
-                            Dim ZipEnt2 As Zip.ZipEntry
-                            ZipEnt2 = ModZip2.GetNextEntry
-                            While ZipEnt2 IsNot Nothing
+                            Dim AudioZip As New Zip.ZipInputStream(File.OpenRead(strExtraDatafile))
+                            Dim AudioEnt As Zip.ZipEntry
+                            AudioEnt = AudioZip.GetNextEntry
+                            While AudioEnt IsNot Nothing
                                 intCounter += 1
-                                Dim strEntry2 As String = ZipEnt2.ToString
+                                Dim strAudioEntry As String = AudioEnt.ToString
 
-                                If strEntry2.ToLower.EndsWith(".wav") Or strEntry2.ToLower.EndsWith(".ogg") Or strEntry2.ToLower.EndsWith(".mp3") Then strEntry2 = "audio\" & Path.GetFileName(ZipEnt2.ToString)
-                                myXmlTextWriter.WriteElementString("File" & intCounter, strEntry2)
-                                If strEntry2.ToLower.EndsWith(".mp3") Or strEntry2.ToLower.EndsWith(".ogg") Then
-                                    If strEntry2.ToLower.EndsWith(".mp3") Then bFoundMP3 = True
-                                    If strEntry2.ToLower.EndsWith(".ogg") Then bFoundOGG = True
-                                    strEntry2 = "audio\" & Path.GetFileNameWithoutExtension(ZipEnt2.ToString) & ".wav"
+                                If strAudioEntry.ToLower.EndsWith(".wav") Or strAudioEntry.ToLower.EndsWith(".ogg") Or strAudioEntry.ToLower.EndsWith(".mp3") Then strAudioEntry = "audio\" & Path.GetFileName(AudioEnt.ToString)
+                                myXmlTextWriter.WriteElementString("File" & intCounter, strAudioEntry)
+                                If strAudioEntry.ToLower.EndsWith(".mp3") Or strAudioEntry.ToLower.EndsWith(".ogg") Then
+                                    If strAudioEntry.ToLower.EndsWith(".mp3") Then bFoundMP3 = True
+                                    If strAudioEntry.ToLower.EndsWith(".ogg") Then bFoundOGG = True
+                                    strAudioEntry = "audio\" & Path.GetFileNameWithoutExtension(AudioEnt.ToString) & ".wav"
                                     intCounter += 1
-                                    myXmlTextWriter.WriteElementString("File" & intCounter, strEntry2)
+                                    myXmlTextWriter.WriteElementString("File" & intCounter, strAudioEntry)
                                 End If
 
-                                ZipEnt2 = ModZip2.GetNextEntry
+                                AudioEnt = AudioZip.GetNextEntry
                             End While
-                            ModZip2.Close()
+                            AudioZip.Close()
                         Catch
 
                         End Try
