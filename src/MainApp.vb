@@ -221,9 +221,7 @@ Partial Public Class main
                 XmlDoc.Close()
                 Exit Sub
             End If
-            strFile = ""
             While True
-                strFile = ""
                 XmlDoc.Read()
                 ' Once the entries run out ReadString returns an empty string. An entry with empty
                 ' text also ends the loop, leaving the entries after it in place.
