@@ -52,7 +52,7 @@ Partial Public Class main
                 ' The placeholder preview is set before the old temp folders are removed and the
                 ' new package is unpacked.
                 If picModScren.Image IsNot Nothing Then picModScren.Image.Dispose()
-                picModScren.Image = System.Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(ApplicationPath & "\load.bmp")))
+                picModScren.Image = System.Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(ApplicationPath & "\" & DefaultImage)))
 
                 'Aufräumen. Löschen von Dateien aus einer evtl. vorherigen Suche
                 IO.Directory.Delete(TempPath, True)
@@ -185,10 +185,10 @@ Partial Public Class main
 
                     picModScren.Image = System.Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(TempImgPath & "\" & lstModListAskSelectedItem() & ".bmp")))
                 Else
-                    picModScren.Image = System.Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(ApplicationPath & "\load.bmp")))
+                    picModScren.Image = System.Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(ApplicationPath & "\" & DefaultImage)))
                 End If
             Catch ex As Exception
-                picModScren.Image = System.Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(ApplicationPath & "\load.bmp")))
+                picModScren.Image = System.Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(ApplicationPath & "\" & DefaultImage)))
             End Try
 
         Else

@@ -460,7 +460,7 @@ Partial Public Class main
     Private Sub lstModList_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstModList.SelectedIndexChanged
         ' The placeholder image is shown before the slower reads below, in place of the last one.
         If picModScren.Image IsNot Nothing Then picModScren.Image.Dispose()
-        picModScren.Image = System.Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(ApplicationPath & "\load.bmp")))
+        picModScren.Image = System.Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(ApplicationPath & "\" & DefaultImage)))
         Me.Cursor = Cursors.WaitCursor
         ' States are re-read on every selection so the install check sees the current state files.
         ReadModStates()
