@@ -359,7 +359,7 @@ Partial Public Class main
     ' Sort the items by a column.
     ' Let FirstColumnOrder choose the sort order
     ' based on the requested sorting column.
-    Private Function FirstColumnOrder(ByVal SortingColumn As Integer, ByVal SortOrder As SortOrder) As Boolean
+    Private Sub FirstColumnOrder(ByVal SortingColumn As Integer, ByVal SortOrder As SortOrder)
         ' The column that gets the indicator is m_SortingColumn, not the one at index
         ' SortingColumn, so the caller must set m_SortingColumn first. The index only drives the
         ' comparer.
@@ -406,7 +406,7 @@ Partial Public Class main
         ' Sort.
         lstModList.Sort()
 
-    End Function
+    End Sub
     Private m_SortingColumn As ColumnHeader
     Private sort_order As System.Windows.Forms.SortOrder
     Private Sub lstModList_ColumnClick(ByVal sender As System.Object, _
@@ -554,7 +554,7 @@ Partial Public Class main
     ''' strOriginal, the shape ReadModStates reads back. An existing file is overwritten. On failure
     ''' only a message box is shown.
     ''' </summary>
-    Public Function WriteEmptyModStateFiles(ByVal File As String) As Boolean
+    Public Sub WriteEmptyModStateFiles(ByVal File As String)
         Try
             Dim writer As New XmlTextWriter(File, System.Text.Encoding.UTF8)
             With writer
@@ -573,7 +573,7 @@ Partial Public Class main
         Catch ex As Exception
             MessageBox.Show(strSavingModStateFileFailed, strError, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
-    End Function
+    End Sub
     Public Sub RefreshModStats()
         Dim iLevelCount As Integer
         'Leere alles aus 
