@@ -27,15 +27,15 @@ Public Class Setup
     ''' be written back unchanged, because saving rewrites the whole settings file and any field
     ''' left out would be lost.
     ''' </summary>
-    Private iColumnWith0 As String
-    Private iColumnWith1 As String
-    Private iColumnWith2 As String
-    Private iColumnWith3 As String
-    Private iColumnWith4 As String
-    Private iColumnWith5 As String
-    Private iFrmSizeX As String
-    Private iFrmSizeY As String
-    Private iColumnOrder As String
+    Private strColumnWith0 As String
+    Private strColumnWith1 As String
+    Private strColumnWith2 As String
+    Private strColumnWith3 As String
+    Private strColumnWith4 As String
+    Private strColumnWith5 As String
+    Private strFrmSizeX As String
+    Private strFrmSizeY As String
+    Private strColumnOrder As String
     Private cfgTR1Path As String
     Private cfgTR2Path As String
     Private cfgTR3Path As String
@@ -82,15 +82,15 @@ Public Class Setup
                 cfgLngFile = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & SetupFile, "Application", ApplicationName, "LngFile")
                 strSortColumn = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & SetupFile, "Application", ApplicationName, "SortColumn")
                 strLastPlayed = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & SetupFile, "Application", ApplicationName, "LastPlayed")
-                iColumnWith0 = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & SetupFile, "Application", ApplicationName, "ColumnWith0")
-                iColumnWith1 = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & SetupFile, "Application", ApplicationName, "ColumnWith1")
-                iColumnWith2 = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & SetupFile, "Application", ApplicationName, "ColumnWith2")
-                iColumnWith3 = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & SetupFile, "Application", ApplicationName, "ColumnWith3")
-                iColumnWith4 = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & SetupFile, "Application", ApplicationName, "ColumnWith4")
-                iColumnWith5 = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & SetupFile, "Application", ApplicationName, "ColumnWith5")
-                iColumnOrder = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & SetupFile, "Application", ApplicationName, "SortingColumnOrder")
-                iFrmSizeX = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & SetupFile, "Application", ApplicationName, "FrmSizeX")
-                iFrmSizeY = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & SetupFile, "Application", ApplicationName, "FrmSizeY")
+                strColumnWith0 = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & SetupFile, "Application", ApplicationName, "ColumnWith0")
+                strColumnWith1 = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & SetupFile, "Application", ApplicationName, "ColumnWith1")
+                strColumnWith2 = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & SetupFile, "Application", ApplicationName, "ColumnWith2")
+                strColumnWith3 = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & SetupFile, "Application", ApplicationName, "ColumnWith3")
+                strColumnWith4 = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & SetupFile, "Application", ApplicationName, "ColumnWith4")
+                strColumnWith5 = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & SetupFile, "Application", ApplicationName, "ColumnWith5")
+                strColumnOrder = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & SetupFile, "Application", ApplicationName, "SortingColumnOrder")
+                strFrmSizeX = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & SetupFile, "Application", ApplicationName, "FrmSizeX")
+                strFrmSizeY = XMLFiles.ReadSingleEntry(ApplicationPath & "\" & SetupFile, "Application", ApplicationName, "FrmSizeY")
 
                 ' ReadSingleEntry returns the text "NoEntry" or "NoFile" instead of a value. Each
                 ' field swaps that for its own default, such as column widths 275/120/60/70/55/60
@@ -112,40 +112,40 @@ Public Class Setup
                     strLastPlayed = ""
                 End If
 
-                If iColumnWith0 = "NoEntry" Or iColumnWith0 = "NoFile" Then
-                    iColumnWith0 = "275"
+                If strColumnWith0 = "NoEntry" Or strColumnWith0 = "NoFile" Then
+                    strColumnWith0 = "275"
                 End If
 
-                If iColumnWith1 = "NoEntry" Or iColumnWith1 = "NoFile" Then
-                    iColumnWith1 = "120"
+                If strColumnWith1 = "NoEntry" Or strColumnWith1 = "NoFile" Then
+                    strColumnWith1 = "120"
                 End If
 
-                If iColumnWith2 = "NoEntry" Or iColumnWith2 = "NoFile" Then
-                    iColumnWith2 = "60"
+                If strColumnWith2 = "NoEntry" Or strColumnWith2 = "NoFile" Then
+                    strColumnWith2 = "60"
                 End If
 
-                If iColumnWith3 = "NoEntry" Or iColumnWith3 = "NoFile" Then
-                    iColumnWith3 = "70"
+                If strColumnWith3 = "NoEntry" Or strColumnWith3 = "NoFile" Then
+                    strColumnWith3 = "70"
                 End If
 
-                If iColumnWith4 = "NoEntry" Or iColumnWith4 = "NoFile" Then
-                    iColumnWith4 = "55"
+                If strColumnWith4 = "NoEntry" Or strColumnWith4 = "NoFile" Then
+                    strColumnWith4 = "55"
                 End If
 
-                If iColumnWith5 = "NoEntry" Or iColumnWith5 = "NoFile" Then
-                    iColumnWith5 = "60"
+                If strColumnWith5 = "NoEntry" Or strColumnWith5 = "NoFile" Then
+                    strColumnWith5 = "60"
                 End If
 
-                If iColumnOrder = "NoEntry" Or iColumnOrder = "NoFile" Then
-                    iColumnOrder = "2"
+                If strColumnOrder = "NoEntry" Or strColumnOrder = "NoFile" Then
+                    strColumnOrder = "2"
                 End If
 
-                If iFrmSizeX = "NoEntry" Or iFrmSizeX = "NoFile" Then
-                    iFrmSizeX = "1024"
+                If strFrmSizeX = "NoEntry" Or strFrmSizeX = "NoFile" Then
+                    strFrmSizeX = "1024"
                 End If
 
-                If iFrmSizeY = "NoEntry" Or iFrmSizeY = "NoFile" Then
-                    iFrmSizeY = "768"
+                If strFrmSizeY = "NoEntry" Or strFrmSizeY = "NoFile" Then
+                    strFrmSizeY = "768"
                 End If
 
                 Dim iMoreModPathsCounter As Integer = 0
@@ -291,15 +291,15 @@ Public Class Setup
                     .WriteElementString("LngFile", CStr(cmbSelLang.SelectedItem))
                     .WriteElementString("SortColumn", strSortColumn)
                     .WriteElementString("LastPlayed", strLastPlayed)
-                    .WriteElementString("ColumnWith0", iColumnWith0)
-                    .WriteElementString("ColumnWith1", iColumnWith1)
-                    .WriteElementString("ColumnWith2", iColumnWith2)
-                    .WriteElementString("ColumnWith3", iColumnWith3)
-                    .WriteElementString("ColumnWith4", iColumnWith4)
-                    .WriteElementString("ColumnWith5", iColumnWith5)
-                    .WriteElementString("SortingColumnOrder", iColumnOrder)
-                    .WriteElementString("FrmSizeX", iFrmSizeX)
-                    .WriteElementString("FrmSizeY", iFrmSizeY)
+                    .WriteElementString("ColumnWith0", strColumnWith0)
+                    .WriteElementString("ColumnWith1", strColumnWith1)
+                    .WriteElementString("ColumnWith2", strColumnWith2)
+                    .WriteElementString("ColumnWith3", strColumnWith3)
+                    .WriteElementString("ColumnWith4", strColumnWith4)
+                    .WriteElementString("ColumnWith5", strColumnWith5)
+                    .WriteElementString("SortingColumnOrder", strColumnOrder)
+                    .WriteElementString("FrmSizeX", strFrmSizeX)
+                    .WriteElementString("FrmSizeY", strFrmSizeY)
                     ' Indices are written from 0 with no gaps, which is the sequence the loading loop
                     ' expects.
                     For iMoreModPathsCounter = 0 To lstMoreModPaths.Items.Count - 1
