@@ -210,8 +210,7 @@ Public Class Setup
         ' file name only.
         Dim LngFiles As String() = System.IO.Directory.GetFiles(ApplicationPath, "lng-*.xml")
         For Each strLngFile As String In LngFiles
-            Dim File As String = System.IO.Path.GetFileName(strLngFile)
-            cmbSelLang.Items.Add(File)
+            cmbSelLang.Items.Add(System.IO.Path.GetFileName(strLngFile))
         Next strLngFile
         ' A language saved earlier takes precedence over the system culture.
         If Not cfgLngFile = "" Then
@@ -222,8 +221,7 @@ Public Class Setup
             ' chosen.
             Dim _lngSystem As String = System.Globalization.CultureInfo.CurrentUICulture.Name
             ' IndexOf returns -1 when there is no dash, so the name is kept whole.
-            Dim dash As Integer = 0
-            dash = _lngSystem.IndexOf("-")
+            Dim dash As Integer = _lngSystem.IndexOf("-")
             If dash >= 0 Then _lngSystem = _lngSystem.Substring(0, dash)
             If cmbSelLang.Items.Contains("lng-" & _lngSystem & ".xml") Then
                 cmbSelLang.SelectedItem = "lng-" & _lngSystem & ".xml"
