@@ -42,8 +42,8 @@ Class ListViewComparer
             ' And binds tighter than Or, so column 2 always sorts as a number. A value like "1.5
             ' MB" becomes 1500.
             If IsNumeric(string_x) And IsNumeric(string_y) Or m_ColumnNumber = 2 Then
-                If string_x <> "" Then string_x = CStr(CDbl((string_x.Replace(" MB", ""))) * 1000)
-                If string_y <> "" Then string_y = CStr(CDbl((string_y.Replace(" MB", ""))) * 1000)
+                If string_x <> "" Then string_x = CStr(CDbl(string_x.Replace(" MB", "")) * 1000)
+                If string_y <> "" Then string_y = CStr(CDbl(string_y.Replace(" MB", "")) * 1000)
                 ' An empty cell stays "", and Val gives 0 for it, so it sorts as zero.
                 Return Val(string_x).CompareTo(Val(string_y))
             ElseIf IsDate(string_x) And IsDate(string_y) Then
